@@ -1,0 +1,35 @@
+Partial Public NotInheritable Class MPIForm
+    Inherits System.Windows.Forms.Form
+    Friend WithEvents tabMultiphaseCalc As System.Windows.Forms.TabPage
+    Friend WithEvents txtNumComps As System.Windows.Forms.TextBox
+    Friend WithEvents lstCompsNormal As System.Windows.Forms.ListView
+    Friend WithEvents colCompsNormalNum As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colCompsNormalName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colCompsNormalRefState As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colPhasesNormalModel As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colSubstancesNormalNum As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colSubstancesAbsentNum As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colPhasesNormalMiscGaps As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colPhasesAbsentMiscGaps As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colPhasesAbsentModel As System.Windows.Forms.ColumnHeader
+    Friend WithEvents mnuPhasesNormalSelectAll As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuContext As System.Windows.Forms.MenuItem
+    Friend WithEvents colUnariesTMax As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colUnariesTMin As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colUnariesSource As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colUnariesName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colUnariesNum As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lstUnaries As System.Windows.Forms.ListView
+    Friend WithEvents txtNumUnaries As System.Windows.Forms.TextBox
+    Friend WithEvents tabUnaries As System.Windows.Forms.TabPage
+    Friend WithEvents mnuPhasesAbsent As System.Windows.Forms.ContextMenu
+    Friend WithEvents mnuPhasesAbsentSelectAll As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSubstancesAbsent As System.Windows.Forms.ContextMenu
+    Friend WithEvents mnuSubstancesAbsentSelectAll As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSubstancesNormal As System.Windows.Forms.ContextMenu
+    Friend WithEvents mnuSubstancesNormalSelectAll As System.Windows.Forms.MenuItem
+    Friend WithEvents butCalculateMultiphase As System.Windows.Forms.Button
+    Friend WithEvents mnuPhasesNormalMiscNone As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPhasesNormalMisc1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPhasesNormalMisc2 As System.Windows.Forms.MenuItem
+End Class
