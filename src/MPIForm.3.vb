@@ -26,7 +26,7 @@ Partial Public NotInheritable Class MPIForm
                 Gaps = thisphase.MiscGaps.ToString
             End If
             ' Any status other than Absent puts the phase in the normal list.
-            If thisphase.Status = PhaseStatus.Absent Then
+            If thisphase.Status = Status.Absent Then
                 AddListViewRow(lstPhasesAbsent, thisphase, thisphase.InitNumber.ToString, _
                                {thisphase.Name, Gaps, thisphase.ModelName, ""})
             Else
@@ -61,7 +61,7 @@ Partial Public NotInheritable Class MPIForm
         lstSubstancesAbsent.Items.Clear()
 
         For Each thissubst As Substance In SubstanceList
-            If thissubst.Status = PhaseStatus.Absent Then
+            If thissubst.Status = Status.Absent Then
                 AddListViewRow(lstSubstancesAbsent, thissubst, thissubst.InitNumber.ToString, _
                                {thissubst.Name, ""})
             Else

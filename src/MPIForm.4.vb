@@ -677,7 +677,7 @@ Partial Public NotInheritable Class MPIForm
 
         Isopleth.AddTraceability()
 
-        Isopleth.SetStandardAxisPSpace()
+        Isopleth.SetStandardAxisPSpace(True)
         Isopleth.Map(0, 0, 1, 1)
 
         ' Clipping is off so the composition and pressure labels at x = 1.04, right of the unit

@@ -300,6 +300,7 @@ Partial Class MainForm
         '
         Me.ToolStripPanel1.Controls.Add(Me.MenuStripMain)
         Me.ToolStripPanel1.Controls.Add(Me.ToolStripMain)
+        Me.ToolStripPanel1.AutoSize = False
         Me.ToolStripPanel1.Dock = System.Windows.Forms.DockStyle.Top
         Me.ToolStripPanel1.Location = New System.Drawing.Point(0, 0)
         Me.ToolStripPanel1.Name = "ToolStripPanel1"

@@ -124,6 +124,8 @@ Public Class MainForm
             Me.mnuShowToolbar.Checked = False
             Me.ToolStripMain.Visible = False
         End If
+        ' Mono's ToolStripPanel does not grow to its second row by itself.
+        ToolStripPanel1.Height = MenuStripMain.Height + If(Settings.ShowMainToolbar, ToolStripMain.Height, 0)
 
         ' statusbar is messed with on creation. tidy it up.
         StatusBar1.Panels(1).Text = ""
@@ -454,7 +456,9 @@ Public Class MainForm
     End Sub
 
     Private Sub FileExitMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
-        Application.Exit()
+        ' Closing the main window ends the program; Mono's Application.Exit would skip FormClosed,
+        ' where the settings are saved.
+        Close()
     End Sub
 
     Private Sub EditCopyBitmapMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditCopyBitmap.Click, _
@@ -519,6 +523,7 @@ Public Class MainForm
             ToolStripMain.Visible = True
             Settings.ShowMainToolbar = True
         End If
+        ToolStripPanel1.Height = MenuStripMain.Height + If(Settings.ShowMainToolbar, ToolStripMain.Height, 0)
     End Sub
 
     Private Sub ArrangeWindowsMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWindowCascade.Click, _

@@ -52,7 +52,7 @@ Public Class MelbemexCmdProcess
         ' Save commands to start_macro file
         using sw as new StreamWriter(Path.Combine(TempFolder, start_macro))
             ' The list is never cleared, so each Run writes every command added so far.
-            For Each command in commands
+            For Each command As String In commands
                 sw.WriteLine(command)
             Next
             sw.Close()

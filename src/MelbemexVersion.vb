@@ -1,3 +1,13 @@
+Imports System.Reflection
+
+<Assembly: AssemblyTitle("MELBEMEX Studio")>
+<Assembly: AssemblyDescription(MelbemexVersion.Comments)>
+<Assembly: AssemblyCompany(MelbemexVersion.Company)>
+<Assembly: AssemblyProduct("MELBEMEX Studio")>
+<Assembly: AssemblyCopyright(MelbemexVersion.Copyright)>
+<Assembly: AssemblyVersion(MelbemexVersion.FileVersion)>
+<Assembly: AssemblyFileVersion(MelbemexVersion.FileVersion)>
+
 Module MelbemexVersion
     ' Build version Major.Minor.Build.Revision
     ' Update this for each release

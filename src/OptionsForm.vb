@@ -176,4 +176,17 @@ Public Class OptionsForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' Puts a shortcut to the program in the user's SendTo folder, so that files sent to it are
+    ''' opened.
+    ''' </summary>
+    Private Sub butAddShortcutToSendTo_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim shell As Object = CreateObject("WScript.Shell")
+        Dim link_name As String = Path.Combine(shell.SpecialFolders("SendTo"), "MELBEMEX Studio.lnk")
+        Dim link As Object = shell.CreateShortcut(link_name)
+        link.TargetPath = Application.ExecutablePath
+        link.Save()
+        MessageBoxInfo("A shortcut to MELBEMEX Studio has been added to the SendTo menu:" & vbNewLine & link_name)
+    End Sub
+
 End Class
