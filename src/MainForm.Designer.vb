@@ -300,6 +300,7 @@ Partial Class MainForm
         '
         Me.ToolStripPanel1.Controls.Add(Me.MenuStripMain)
         Me.ToolStripPanel1.Controls.Add(Me.ToolStripMain)
+        ' Mono sizes an auto-sized panel to its first row only, which would hide the toolbar.
         Me.ToolStripPanel1.AutoSize = False
         Me.ToolStripPanel1.Dock = System.Windows.Forms.DockStyle.Top
         Me.ToolStripPanel1.Location = New System.Drawing.Point(0, 0)

@@ -124,8 +124,6 @@ Public Class MainForm
             Me.mnuShowToolbar.Checked = False
             Me.ToolStripMain.Visible = False
         End If
-        ' Mono's ToolStripPanel does not grow to its second row by itself.
-        ToolStripPanel1.Height = MenuStripMain.Height + If(Settings.ShowMainToolbar, ToolStripMain.Height, 0)
 
         ' statusbar is messed with on creation. tidy it up.
         StatusBar1.Panels(1).Text = ""
@@ -523,7 +521,6 @@ Public Class MainForm
             ToolStripMain.Visible = True
             Settings.ShowMainToolbar = True
         End If
-        ToolStripPanel1.Height = MenuStripMain.Height + If(Settings.ShowMainToolbar, ToolStripMain.Height, 0)
     End Sub
 
     Private Sub ArrangeWindowsMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWindowCascade.Click, _
