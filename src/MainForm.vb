@@ -729,6 +729,10 @@ Public Class MainForm
         If Settings.MagnifierOnTop = True Then
             MagnifierForm.Instance.TopMost = True
             MagnifierForm.Instance.Owner = Nothing
+            ' Mono leaves a shown form whose owner is cleared under its hidden parking window, so
+            ' it never shows again; toggling ShowInTaskbar gives it a new top-level window.
+            MagnifierForm.Instance.ShowInTaskbar = Not MagnifierForm.Instance.ShowInTaskbar
+            MagnifierForm.Instance.ShowInTaskbar = Not MagnifierForm.Instance.ShowInTaskbar
         Else
             MagnifierForm.Instance.TopMost = False
             MagnifierForm.Instance.Owner = Me
