@@ -493,6 +493,10 @@ Partial Public NotInheritable Class MPIForm
         ' Messages from a previous run are cleared before the new calculation starts.
         SteppedCalcProgress.lstMessages.Items.Clear()
         SteppedCalcProgress.butCancel.Text = "Stop Calculation"
+        ' Under Mono a hidden MDI child shown again stays under the other windows; parenting it
+        ' again puts it on top.
+        SteppedCalcProgress.MdiParent = Nothing
+        SteppedCalcProgress.MdiParent = My.Forms.MainForm
 
         If radCalcTypeSteppedTemp.Checked Then
             DoSteppedTempCalculation()
