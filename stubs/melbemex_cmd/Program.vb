@@ -414,6 +414,15 @@ Module Program
                     AddSeries(PhaseLabel(p), Function(r) Ratio(CompVal(r, pp, c, False), CompIn(r, AllPhases(), c, False)))
                 Next
                 Return "Fraction of " & comps(c) & " in phase"
+            Case "CHEMICAL_POTENTIAL COMPONENT", "COMPONENT_ACTIVITY COMPONENT"
+                ' Each component present sits alone in a pure phase (the engine stand-in's model):
+                ' its activity is 1 and its chemical potential is G per mole of the system.
+                Dim activity As Boolean = key.StartsWith("COMPONENT_ACTIVITY")
+                For c As Integer = 0 To comps.Count - 1
+                    Dim cc As Integer = c
+                    AddSeries(comps(c), Function(r) If(CompIn(r, AllPhases(), cc, False) <= 0, Undefined, If(activity, 1, Ratio(Thermal(r, 2), AllPhases().Sum(Function(p) PhaseVal(r, p, False))))))
+                Next
+                Return If(activity, "Activity", "Chemical potential / J/mol")
             Case "ENTHALPY SYSTEM", "ENTHALPY LINEAR", "ENTHALPY PHASE"
                 AddSeries("", Function(r) Thermal(r, 0))
                 Return "Enthalpy / J"
