@@ -138,31 +138,12 @@ Public Class CalculationTests
 
         ' Tabulate: the save dialog is answered with a file name.
         Dim table As String = Path.ChangeExtension(mpi.FileName, ".csv")
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                               If dlg Is Nothing Then Return
-                               t.Stop()
-                               Dim all As List(Of Control) = AllControls(dlg)
-                               all.OfType(Of ComboBox).First(Function(c) c.Text = "fecr").Text = table
-                               all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
-                           End Sub
-        t.Start()
-        CType(FindControl(window, "butTabulate"), Button).PerformClick()
-        t.Dispose()
+        Answering(Sub() CType(FindControl(window, "butTabulate"), Button).PerformClick(), "Save",
+                  Sub(dlg) AllControls(dlg).OfType(Of ComboBox).First(Function(c) c.Text = "fecr").Text = table)
         Dim lines As String() = File.ReadAllLines(table)
         Assert.Equal("""Temperature / K"",""Enthalpy / J""", lines(0))
         Assert.Equal(7, lines.Length)
     End Sub
-
-    Private Shared Function AllControls(ByVal c As Control) As List(Of Control)
-        Dim list As New List(Of Control)
-        For Each child As Control In c.Controls
-            list.Add(child)
-            list.AddRange(AllControls(child))
-        Next
-        Return list
-    End Function
 
     <Fact>
     Public Sub MelbemexCmdRefusesAnUnknownCommandWithExitCode1()
@@ -174,22 +155,6 @@ Public Class CalculationTests
         Assert.Equal(1, p.ExitCode)
         Assert.Contains("unknown command: FLY AWAY", err)
     End Sub
-
-    ' The text of the message box the action shows (Mono's message box form keeps it in a field).
-    Private Shared Function MessageShown(ByVal action As Action) As String
-        Dim text As String = Nothing
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
-                               If box Is Nothing Then Return
-                               text = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box)
-                               box.Close()
-                           End Sub
-        t.Start()
-        action()
-        t.Dispose()
-        Return text
-    End Function
 
     ' A file of /proc/<id>/ ("" when the process has gone); for "cwd", the folder it links to.
     Private Shared Function ProcFile(ByVal id As Integer, ByVal name As String) As String
@@ -218,7 +183,7 @@ Public Class CalculationTests
 
         File.Move(exe, exe & ".away")
         Try
-            Assert.Equal("Could not find the MELBEMEX Classic Interface exe.", MessageShown(click))
+            Assert.Equal("Could not find the MELBEMEX Classic Interface exe.", WithDialogsClosed(click))
         Finally
             File.Move(exe & ".away", exe)
         End Try

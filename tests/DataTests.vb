@@ -6,9 +6,6 @@ Public Class DataTests
 
     <Fact>
     Public Sub SearchedSystemContinuesIntoAnMPIWindowWithItsAbsentPhases()
-        ' Continue parents the new window to the program's one main window, the first one made; an
-        ' earlier test may have closed that one, so this test's window takes its place.
-        GetType(MainForm).GetField("inst", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
         Dim main As MainForm = NewMainForm()
         Dim dlg As NewSystemForm = ShowNewSystemForm()
         Search(dlg, "fe cr")

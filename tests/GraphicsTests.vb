@@ -9,12 +9,6 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Class GraphicsTests
 
-    ' A new main window that is also MainForm.Instance, as the program's only main window is.
-    Private Function NewMain() As MainForm
-        GetType(MainForm).GetField("inst", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
-        Return NewMainForm()
-    End Function
-
     Private Function Graphs(ByVal main As MainForm) As List(Of GraphicsForm)
         Return main.MdiChildren.OfType(Of GraphicsForm).ToList()
     End Function
@@ -23,45 +17,12 @@ Public Class GraphicsTests
         Dim file As String = Path.Combine(NewTempFolder(), "t.mta")
         IO.File.WriteAllText(file, text)
         Dim g As New GraphicsForm(file)
-        message = MessageShownBy(Sub() g.LoadMetafile())
+        message = WithDialogsClosed(Sub() g.LoadMetafile())
         Return g.NumberOfMetafileObjects
-    End Function
-
-    ' The text of the first message box the action shows (Mono draws it, so it is no control's text).
-    Private Function MessageShownBy(ByVal action As Action) As String
-        Dim text As String = Nothing
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                   Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                   If text Is Nothing And field IsNot Nothing Then text = CStr(field.GetValue(f))
-                                   f.Close()
-                               Next
-                           End Sub
-        t.Start()
-        action()
-        t.Dispose()
-        Return text
     End Function
 
     Private Sub Raise(ByVal target As Control, ByVal name As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {e})
-    End Sub
-
-    ' Runs the action while a timer presses the default button (Yes, OK) of every modal box.
-    Private Sub Accepting(ByVal action As Action)
-        Dim t As New Timer With {.Interval = 300}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If f.Modal AndAlso f.AcceptButton IsNot Nothing Then f.AcceptButton.PerformClick()
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Dispose()
-        End Try
     End Sub
 
     Private Function PdfPagesPrintedAfter(ByVal since As Date) As Integer
@@ -80,7 +41,7 @@ Public Class GraphicsTests
 
     <Fact>
     Public Sub MetafilesOpenFromFilesDropAndRecentListAndMissingOnesAreSkipped()
-        Dim main As MainForm = NewMain()
+        Dim main As MainForm = NewMainForm()
         main.LoadFiles({DataFile("sample2.mxp"), DataFile("missing.mta"), ProgramFolder, DataFile("sample1.mta")})
         Assert.Equal({"sample1.mta", "sample2.mxp"}, Graphs(main).Select(Function(g) Path.GetFileName(g.FileName)))
         Assert.Equal(24, Graphs(main)(0).NumberOfMetafileObjects)
@@ -102,8 +63,8 @@ Public Class GraphicsTests
 
     <Fact>
     Public Sub MalformedMetafileGivesTheProgramsMessageAndKeepsWhatWasRead()
-        Dim main As MainForm = NewMain()
-        Dim message As String = MessageShownBy(Sub() main.LoadFile(DataFile("malformed.mta")))
+        Dim main As MainForm = NewMainForm()
+        Dim message As String = WithDialogsClosed(Sub() main.LoadFile(DataFile("malformed.mta")))
         Assert.Contains("Parameter conversion error loading metafile." & vbCrLf & "LINE_START dashed", message)
         Assert.Equal(4, Graphs(main).Single().NumberOfMetafileObjects)
         main.Dispose()
@@ -132,7 +93,7 @@ Public Class GraphicsTests
 
     <Fact>
     Public Sub GraphIsDrawnColouredOrDashedThinOrThick()
-        Dim main As MainForm = NewMain()
+        Dim main As MainForm = NewMainForm()
         Dim g As GraphicsForm = main.LoadMetafile(DataFile("sample1.mta"))
         Dim draw = Function(coloured As Boolean, thin As Boolean)
                        Settings.UseColouredLines = coloured
@@ -159,7 +120,7 @@ Public Class GraphicsTests
 
     <Fact>
     Public Sub SaveAsMetafileReopensAndBitmapsHaveTheSetWidth()
-        Dim main As MainForm = NewMain()
+        Dim main As MainForm = NewMainForm()
         Dim g As GraphicsForm = main.LoadMetafile(DataFile("sample1.mta"))
         Dim folder As String = NewTempFolder()
         g.SaveAsMetafile(Path.Combine(folder, "saved.mta"))
@@ -178,20 +139,20 @@ Public Class GraphicsTests
 
     <Fact>
     Public Sub PrintAndPrintAllReachThePdfPrinter()
-        Dim main As MainForm = NewMain()
+        Dim main As MainForm = NewMainForm()
         main.LoadFiles({DataFile("sample1.mta"), DataFile("sample2.mxp")})
         Dim since As Date = Now.AddSeconds(-1)
-        Accepting(Sub() FindMenuItem(main.MainMenuStrip.Items, "mnuFilePrint").PerformClick())
+        Answering(Sub() FindMenuItem(main.MainMenuStrip.Items, "mnuFilePrint").PerformClick())
         Assert.Equal(1, PdfPagesPrintedAfter(since))
         since = Now.AddSeconds(-1)
-        Accepting(Sub() FindMenuItem(main.MainMenuStrip.Items, "mnuFilePrintAll").PerformClick())
+        Answering(Sub() FindMenuItem(main.MainMenuStrip.Items, "mnuFilePrintAll").PerformClick())
         Assert.Equal(2, PdfPagesPrintedAfter(since))
         main.Dispose()
     End Sub
 
     <Fact>
     Public Sub CopyAsBitmapFromTheEditAndContextMenus()
-        Dim main As MainForm = NewMain()
+        Dim main As MainForm = NewMainForm()
         Dim g As GraphicsForm = main.LoadMetafile(DataFile("sample1.mta"))
         FindMenuItem(main.MainMenuStrip.Items, "mnuEditCopyBitmap").PerformClick()
         FindControl(g, "GraphicsArea").ContextMenuStrip.Items("mnuContextCopyBitmap").PerformClick()
@@ -204,7 +165,7 @@ Public Class GraphicsTests
 
     <Fact>
     Public Sub MagnifierStatusBarAndReload()
-        Dim main As MainForm = NewMain()
+        Dim main As MainForm = NewMainForm()
         Dim file As String = Path.Combine(NewTempFolder(), "r.mta")
         IO.File.Copy(DataFile("sample1.mta"), file)
         Dim g As GraphicsForm = main.LoadMetafile(file)
@@ -246,7 +207,7 @@ Public Class GraphicsTests
 
     <Fact>
     Public Sub RecentFilesMoveToTheTopAndTheOldestIsDropped()
-        Dim main As MainForm = NewMain()
+        Dim main As MainForm = NewMainForm()
         Dim folder As String = NewTempFolder()
         Dim names = Enumerable.Range(0, 22).Select(Function(i) Path.Combine(folder, i & ".mta")).ToList()
         names.ForEach(Sub(n) File.WriteAllText(n, ""))
@@ -265,7 +226,7 @@ Public Class GraphicsTests
 
     <Fact>
     Public Sub WindowMenuArrangesAndClosesAndExitSavesAndDeinitialises()
-        Dim main As MainForm = NewMain()
+        Dim main As MainForm = NewMainForm()
         main.LoadFiles({DataFile("sample1.mta"), DataFile("sample2.mxp")})
         Dim items = main.MainMenuStrip.Items
         FindMenuItem(items, "mnuWindowVertical").PerformClick()

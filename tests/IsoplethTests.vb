@@ -31,9 +31,9 @@ Public Class IsoplethTests
         Dim px As Integer = CInt((0.3 - p0.X) / (p1.X - p0.X) * sz.Width)
         Dim py As Integer = CInt((2000 - p0.Y) / (p1.Y - p0.Y) * sz.Height)
         Dim found As String = Nothing
-        Answer("Add Label", Sub() area.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                   Invoke(area, {New MouseEventArgs(MouseButtons.Left, 1, px, py, 0)}),
-               Sub(dlg) found = FindControl(dlg, "txtPhasesFound").Text)
+        Answering(Sub() area.GetType().GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                      Invoke(area, {New MouseEventArgs(MouseButtons.Left, 1, px, py, 0)}),
+                  "Add Label", Sub(dlg) found = FindControl(dlg, "txtPhasesFound").Text)
         Assert.Equal("BCC + LIQUID", found)
         Dim label = Drawn(Of GraphicsForm.MELBEMEXMetafile.Label)(iso).Last()
         Assert.Equal("|I|KBCC + LIQUID", label.Text)
@@ -82,7 +82,7 @@ Public Class IsoplethTests
         While Not Drawn(Of GraphicsForm.MELBEMEXMetafile.Join)(iso).Any() AndAlso Date.Now < limit
             Application.DoEvents()
         End While
-        Answer("Yes", Sub() iso.Close())
+        Answering(Sub() iso.Close(), "Yes")
         WaitFinished(iso)
         Assert.Equal("Isopleth - Finished (aborted early by user)", iso.Text)
         Assert.False(iso.IsDisposed)
@@ -96,9 +96,6 @@ Public Class IsoplethTests
     ''' </summary>
     Private Function RunMapped(main As MainForm, mpiFile As String, tLow As String, tHigh As String,
                                Optional setup As Action(Of MPIForm) = Nothing, Optional wait As Boolean = True) As IsoplethForm
-        ' The pointer is kept off the diagram: its enter/leave handlers write to the status bar of
-        ' MainForm.Instance, the first main window of this test run, which may be disposed by now.
-        Cursor.Position = Drawing.Point.Empty
         main.LoadMPIFile(DataFile(mpiFile))
         Dim mpi As MPIForm = main.MdiChildren.OfType(Of MPIForm).Single()
         CType(FindControl(mpi, "TabControl"), TabControl).SelectedTab = FindControl(mpi, "tabMappedCalc")
@@ -127,38 +124,6 @@ Public Class IsoplethTests
     Private Function Drawn(Of T)(iso As GraphicsForm) As List(Of T)
         Dim mta = GetType(GraphicsForm).GetField("mtafile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(iso)
         Return CType(mta, IEnumerable).OfType(Of T)().ToList()
-    End Function
-
-    ''' <summary>
-    ''' Runs the action while a timer answers each modal dialog that opens by clicking its button
-    ''' with the given text, after letting seen look at it.
-    ''' </summary>
-    Private Sub Answer(button As String, action As Action, Optional seen As Action(Of Form) = Nothing)
-        Dim known As New List(Of Form)(Application.OpenForms.Cast(Of Form))
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If Not known.Contains(f) AndAlso f.Modal Then
-                                       Dim b = AllControls(f).OfType(Of Button).FirstOrDefault(Function(c) c.Text.Replace("&", "") = button)
-                                       If b IsNot Nothing Then
-                                           known.Add(f)
-                                           If seen IsNot Nothing Then seen(f)
-                                           b.PerformClick()
-                                       End If
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
-    End Sub
-
-    Private Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(AllControls(k)))
     End Function
 
 End Class
