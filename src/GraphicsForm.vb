@@ -654,7 +654,10 @@ Public Class GraphicsForm
 
             ElseIf TypeOf (nextobject) Is MELBEMEXMetafile.Polygon Then
                 Dim nextpoly As MELBEMEXMetafile.Polygon = nextobject
-                PrintLine(filenum, "POLYGON  ?????")
+                PrintLine(filenum, String.Format("POLYGON  ?????  {0}", nextpoly.Colour))
+                For Each point As PointD In nextpoly.Points
+                    PrintLine(filenum, String.Format("{0,-14:G}  {1,-14:G}", point.X, point.Y))
+                Next
             End If
         Next
 

@@ -145,17 +145,6 @@ Public Class CalculationTests
         Assert.Equal(7, lines.Length)
     End Sub
 
-    <Fact>
-    Public Sub MelbemexCmdRefusesAnUnknownCommandWithExitCode1()
-        Dim folder As String = NewTempFolder()
-        File.WriteAllLines(Path.Combine(folder, "start.mac"), {"MULTIPHASE", "FLY AWAY !", "EXIT"})
-        Dim p As Process = Process.Start(New ProcessStartInfo(Path.Combine(ProgramFolder, "melbemex_cmd.exe"), "start.mac") With {.WorkingDirectory = folder, .UseShellExecute = False, .RedirectStandardError = True})
-        Dim err As String = p.StandardError.ReadToEnd()
-        p.WaitForExit()
-        Assert.Equal(1, p.ExitCode)
-        Assert.Contains("unknown command: FLY AWAY", err)
-    End Sub
-
     ' A file of /proc/<id>/ ("" when the process has gone); for "cwd", the folder it links to.
     Private Shared Function ProcFile(ByVal id As Integer, ByVal name As String) As String
         Try

@@ -125,6 +125,14 @@ Public Class GraphicsTests
         Dim folder As String = NewTempFolder()
         g.SaveAsMetafile(Path.Combine(folder, "saved.mta"))
         Assert.Equal(24, main.LoadMetafile(Path.Combine(folder, "saved.mta")).NumberOfMetafileObjects)
+        ' Two polygons of different colours: the reopened graph draws the same bitmap.
+        Dim polygons As String = Path.Combine(folder, "polygons.mta")
+        File.WriteAllLines(polygons, {"MAP 0 10 0 10", "POLYGON a 3", "1 1", "4 1", "4 4", "POLYGON b 5", "5 5", "9 6", "6 9"})
+        Dim original As GraphicsForm = main.LoadMetafile(polygons)
+        original.SaveAsMetafile(Path.Combine(folder, "resaved.mta"))
+        original.SaveAsBitmap(Path.Combine(folder, "before.bmp"), ImageFormat.Bmp, 650)
+        main.LoadMetafile(Path.Combine(folder, "resaved.mta")).SaveAsBitmap(Path.Combine(folder, "after.bmp"), ImageFormat.Bmp, 650)
+        Assert.Equal(File.ReadAllBytes(Path.Combine(folder, "before.bmp")), File.ReadAllBytes(Path.Combine(folder, "after.bmp")))
         Settings.BitmapWidth = 650
         g.SaveAsBitmap(Path.Combine(folder, "saved.png"), ImageFormat.Png, Settings.BitmapWidth)
         g.SaveAsBitmap(Path.Combine(folder, "saved.bmp"), ImageFormat.Bmp, Settings.BitmapWidth)
