@@ -494,9 +494,11 @@ Partial Public NotInheritable Class MPIForm
         SteppedCalcProgress.lstMessages.Items.Clear()
         SteppedCalcProgress.butCancel.Text = "Stop Calculation"
         ' Under Mono a hidden MDI child shown again stays under the other windows; parenting it
-        ' again puts it on top.
-        SteppedCalcProgress.MdiParent = Nothing
-        SteppedCalcProgress.MdiParent = My.Forms.MainForm
+        ' again puts it on top. A shown one is not parented again: Mono fails on that.
+        If Not SteppedCalcProgress.Visible Then
+            SteppedCalcProgress.MdiParent = Nothing
+            SteppedCalcProgress.MdiParent = My.Forms.MainForm
+        End If
 
         If radCalcTypeSteppedTemp.Checked Then
             DoSteppedTempCalculation()

@@ -253,7 +253,7 @@ Public Class NewSystemForm
         End If
         lv1.EnsureVisible(0)
         For Each lvi As ListViewItem In lv1.SelectedItems
-            lv1.Items.RemoveAt(lvi.Index)
+            lv1.Items.Remove(lvi)
             lvi.Selected = False
             lv2.Items.Add(lvi)
         Next
@@ -657,14 +657,14 @@ Public Class NewSystemForm
                 If NumPhasesNormal > 0 And NumUnariesNormal > 0 Then
                     butContinue.Enabled = True
                 End If
-
-                ' Make sure that we don't miss any potential searches.
-                If SystemSearchNeeded Then
-                    ' Redo the search to take account of any further changes to the
-                    ' search list or system name.
-                    DoSystemSearch()
-                End If
         End Select
+
+        ' Make sure that we don't miss any potential searches.
+        If SystemSearchNeeded Then
+            ' Redo the search to take account of any further changes to the
+            ' search list or system name.
+            DoSystemSearch()
+        End If
     End Sub
 
 #End Region

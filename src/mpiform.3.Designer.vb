@@ -1232,7 +1232,7 @@ Partial Class MPIForm
         '
         Me.cmbCalcSteppedTempUnit.Anchor = System.Windows.Forms.AnchorStyles.Left
         Me.cmbCalcSteppedTempUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cmbCalcSteppedTempUnit.Items.AddRange(New Object() {"K", "°C", "°F", "°R"})
+        Me.cmbCalcSteppedTempUnit.Items.AddRange(New Object() {"K", "°C", "°F", "R"})
         Me.cmbCalcSteppedTempUnit.Location = New System.Drawing.Point(213, 16)
         Me.cmbCalcSteppedTempUnit.Name = "cmbCalcSteppedTempUnit"
         Me.tblMultiphaseConditions.SetRowSpan(Me.cmbCalcSteppedTempUnit, 2)
@@ -1755,7 +1755,7 @@ Partial Class MPIForm
         '
         Me.cmbCalcMappedTempUnit.Anchor = System.Windows.Forms.AnchorStyles.Left
         Me.cmbCalcMappedTempUnit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cmbCalcMappedTempUnit.Items.AddRange(New Object() {"K", "°C", "°F", "°R"})
+        Me.cmbCalcMappedTempUnit.Items.AddRange(New Object() {"K", "°C", "°F", "R"})
         Me.cmbCalcMappedTempUnit.Location = New System.Drawing.Point(213, 16)
         Me.cmbCalcMappedTempUnit.Name = "cmbCalcMappedTempUnit"
         Me.tblMappedConditions.SetRowSpan(Me.cmbCalcMappedTempUnit, 2)

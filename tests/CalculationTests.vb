@@ -145,6 +145,27 @@ Public Class CalculationTests
         Assert.Equal(7, lines.Length)
     End Sub
 
+    <Fact>
+    Public Sub CalculateAgainWhileTheProgressWindowIsShownAfterStop()
+        Dim mpi As MPIForm = OpenMpi("fecr.mpi")
+        Calculate(mpi, "radCalcTypeSteppedTemp", 1000, True)
+        Dim progress As SteppedCalcProgressForm = Calculate(mpi, "radCalcTypeSteppedTemp", 5)
+        Assert.True(progress.Visible)
+        Assert.Same(progress, Main().ActiveMdiChild)
+        Assert.Contains("Calculation completed with no warnings or errors.", Messages(progress))
+    End Sub
+
+    <Fact>
+    Public Sub RankineRunWritesItsUnitAndTheGphWindowPreselectsIt()
+        Dim mpi As MPIForm = OpenMpi("fecr.mpi")
+        CType(FindControl(mpi, "cmbCalcSteppedTempUnit"), ComboBox).SelectedItem = "R"
+        FindControl(mpi, "txtCalcSteppedTempLow").Text = "600"
+        FindControl(mpi, "txtCalcSteppedTempHigh").Text = "3600"
+        Dim progress As SteppedCalcProgressForm = Calculate(mpi, "radCalcTypeSteppedTemp", 5)
+        Assert.Contains("TEMPUNIT 3", File.ReadAllLines(Path.ChangeExtension(mpi.FileName, ".gph")))
+        Assert.Equal("R", FindControl(LoadResult(progress), "cmbTempUnit").Text)
+    End Sub
+
     ' A file of /proc/<id>/ ("" when the process has gone); for "cwd", the folder it links to.
     Private Shared Function ProcFile(ByVal id As Integer, ByVal name As String) As String
         Try

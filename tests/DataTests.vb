@@ -111,6 +111,36 @@ Public Class DataTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TwoSelectedPhasesMoveTogetherBothWays()
+        NewMainForm().Dispose()
+        Dim dlg As NewSystemForm = ShowNewSystemForm()
+        Search(dlg, "fe cr")
+        CType(FindControl(dlg, "TabControl1"), TabControl).SelectedTab = FindControl(dlg, "tabPhases")
+        Dim normal As ListView = FindControl(dlg, "lstPhasesNormal")
+        Dim absent As ListView = FindControl(dlg, "lstPhasesAbsent")
+        normal.Items(0).Selected = True
+        normal.Items(1).Selected = True
+        CType(FindControl(dlg, "butPhasesMakeAbsent"), Button).PerformClick()
+        Assert.Equal({2, 2}, {normal.Items.Count, absent.Items.Count})
+        absent.Items(0).Selected = True
+        absent.Items(1).Selected = True
+        CType(FindControl(dlg, "butPhasesMakeNormal"), Button).PerformClick()
+        Assert.Equal({4, 0}, {normal.Items.Count, absent.Items.Count})
+        dlg.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ANameTypedWhileAFailingSearchRunsIsSearchedNext()
+        NewMainForm().Dispose()
+        Dim dlg As NewSystemForm = ShowNewSystemForm()
+        FindControl(dlg, "txtNewSystemName").Text = "xx"
+        Search(dlg, "fe")
+        Assert.Equal("4 Phases : 4 Unaries : 7 Ex System Unaries", FindControl(dlg, "txtSearchStatus").Text)
+        Assert.True(FindControl(dlg, "butContinue").Enabled)
+        dlg.Dispose()
+    End Sub
+
     ''' <summary>
     ''' Runs the action on a new-system dialog whose library reads the sample database and
     ''' tests/data/databases/second.tdb, then gives the library back its usual databases.
