@@ -195,7 +195,7 @@ Case2:          If NC4 - N3 > 1 Then
             For I = 1 To MOLD
                 C3 = C2(I)
                 If C3 < 0.0 Then
-                    C3 = Int((C3 - rounding_limits(I) * 0.49) / rounding_limits(I) - Math.Abs(C3) * fudge) * rounding_limits(I)
+                    C3 = Fix((C3 - rounding_limits(I) * 0.49) / rounding_limits(I) - Math.Abs(C3) * fudge) * rounding_limits(I)
                 ElseIf C3 > 0.0 Then
                     ' Example: C3=1.234 with limit 0.01 gives Int(123.89) = 123, so 1.23.
                     C3 = Int((C3 + rounding_limits(I) * 0.49) / rounding_limits(I) + Math.Abs(C3) * fudge) * rounding_limits(I)
@@ -343,9 +343,9 @@ Case3:      '  record the temperature range
     ''' for each phase: five counts, that many x y lines, and a transition line. A missing or
     ''' malformed field throws.
     ''' </summary>
-    Public Shared Sub FapIn(FileNum As Integer, ByVal iinp As Integer, ByVal iform As Integer, x() As Double, y() As Double, transition_data(,) As Double,
-                            nphas As Integer, npoint(,) As Integer, n As Integer, ByVal ncode As String,
-                            ByVal sname As String, ByVal source As String, ByVal ecode As String,
+    Public Shared Sub FapIn(FileNum As Integer, ByRef iinp As Integer, ByRef iform As Integer, x() As Double, y() As Double, transition_data(,) As Double,
+                            ByRef nphas As Integer, npoint(,) As Integer, ByRef n As Integer, ByRef ncode As String,
+                            ByRef sname As String, ByRef source As String, ByRef ecode As String,
                             ByRef h0 As Double, ByRef dfh As Double, ByRef s298 As Double, ipcnt() As Integer)
         Dim note(500) As Integer
         iinp = 0

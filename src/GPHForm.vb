@@ -607,8 +607,8 @@ Public Class GPHForm
         melbemex_cmd.StartInfo.WorkingDirectory = tempDir
         melbemex_cmd.StartInfo.CreateNoWindow = True
         melbemex_cmd.StartInfo.UseShellExecute = False
-        melbemex_cmd.StartInfo.RedirectStandardOutput = True
-        melbemex_cmd.StartInfo.RedirectStandardError = True
+        melbemex_cmd.StartInfo.RedirectStandardOutput = False
+        melbemex_cmd.StartInfo.RedirectStandardError = False
 
         Try
             melbemex_cmd.Start()
@@ -991,7 +991,7 @@ Public Class GPHForm
 
                 'Set selection to the first phase with volume if there is any
                 For i = 1 To num_phases
-                    If phase_has_volume(i) Then Exit For
+                    If phase_has_volume(i) And phase_present(i) Then Exit For
                 Next i
 
                 'Assign the phase with volume to the selected item in lstphases

@@ -130,8 +130,9 @@ Public Class GraphicsForm
 
             'A zero height or width will cause GraphicsBuffer.Allocate() to throw an out-ofmemory-exceptiom!
             If GraphicsArea.ClientSize.Height > 0 And GraphicsArea.ClientSize.Width > 0 Then
-                GraphicsBuffer = GraphicsBufferContext.Allocate( _
-                    GraphicsArea.CreateGraphics(), GraphicsArea.ClientRectangle)
+                Using AreaGraphics As Graphics = GraphicsArea.CreateGraphics()
+                    GraphicsBuffer = GraphicsBufferContext.Allocate(AreaGraphics, GraphicsArea.ClientRectangle)
+                End Using
                 ' Refresh is overridden to redraw the whole graph into the new buffer.
                 Refresh()
             End If
@@ -231,6 +232,11 @@ Public Class GraphicsForm
     End Sub
 
     Private Sub ContextReloadMenu(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuContextReload.Click
+        ' A file moved or deleted since it was opened leaves the graph as it is.
+        If Not IO.File.Exists(orig_filename) Then
+            Utils.MessageBoxError("The file " & orig_filename & " could not be found.")
+            Return
+        End If
         ' Cleared first because LoadMetafile appends.
         mtafile.Clear()
         LoadMetafile()
@@ -483,7 +489,7 @@ Public Class GraphicsForm
                                 End If
 
                             Case "SYMBOL"
-                                If data.Length = 5 Or (data.Length = 6 AndAlso CheckNumericParamsValid(data, New Integer() {2, 3, 4})) Then
+                                If (data.Length = 5 Or data.Length = 6) AndAlso CheckNumericParamsValid(data, New Integer() {2, 3, 4}) Then
                                     Symbol(data(1), CDbl(data(2)), CDbl(data(3)), CDbl(data(4)))
                                 End If
 
@@ -611,14 +617,14 @@ Public Class GraphicsForm
                 ThisTextLine = String.Format("YMAX  {0}", nextaxis.YMax)
                 PrintLine(filenum, ThisTextLine)
 
-                If nextaxis.NumXTicks <> 0 And nextaxis.NumXTicks <> 0 Then
+                If nextaxis.NumXTicks <> 0 Or nextaxis.NumYTicks <> 0 Then
                     ThisTextLine = String.Format("NXTIC  {0}", nextaxis.NumXTicks)
                     PrintLine(filenum, ThisTextLine)
                     ThisTextLine = String.Format("NYTIC  {0}", nextaxis.NumYTicks)
                     PrintLine(filenum, ThisTextLine)
                 End If
 
-                If nextaxis.XTickSpace <> 0 And nextaxis.YTickSpace <> 0 Then
+                If nextaxis.XTickSpace <> 0 Or nextaxis.YTickSpace <> 0 Then
                     ThisTextLine = String.Format("XTIC  {0}", nextaxis.XTickSpace)
                     PrintLine(filenum, ThisTextLine)
                     ThisTextLine = String.Format("YTIC  {0}", nextaxis.YTickSpace)
@@ -985,6 +991,7 @@ Public Class GraphicsForm
         'The resolution of all printers we are likely to use is an integer multiple
         'of 96 dpi so this should give an accurate ( # of printer pixels) value
         CurrentGraphics.DrawRectangle(RectPen, CSng(Position.X - 0.125), CSng(Position.Y - 0.125), 0.25F, 0.25F)
+        RectPen.Dispose()
     End Sub
 
     ''' <summary>
@@ -1374,8 +1381,8 @@ Public Class GraphicsForm
     ''' when a version is drawn.
     ''' </summary>
     Private Sub DrawLogo(ByVal LogoCentre As PointD, ByVal Size As Double, ByVal AddVersion As Boolean, ByVal Version As String)
-        Dim OldPSpace As MELBEMEXMetafile.PSpace = CurrentPSpace
-        Dim OldMap As MELBEMEXMetafile.Map = CurrentMap
+        Dim OldPSpace As MELBEMEXMetafile.PSpace = CurrentPSpace.Clone()
+        Dim OldMap As MELBEMEXMetafile.Map = CurrentMap.Clone()
         Dim OldLogoStyle As Integer
         Dim PSpaceMin, PSpaceMax, MapMin, MapMax As PointD
 
@@ -1852,8 +1859,9 @@ Public Class GraphicsForm
             x1 = (ax.XMin - AxisXOffset) * Xscale
             x2 = (ax.XMax - AxisXOffset) * Xscale
             XTickSpacing = ax.XTickSpace
-            ' Explicit spacing: ticks start at x1 itself.
-            NumXIntervals = Fix((x2 - x1) / XTickSpacing + 0.1F) + 1
+            ' Explicit spacing: ticks start at x1 itself. The mid ticks stop short of x2, which has
+            ' its own tick.
+            NumXIntervals = Fix((x2 - x1) / XTickSpacing - 0.001F) + 1
             x1b = x1 : x2b = x2
         End If
 

@@ -117,7 +117,9 @@ Public Class ListViewColumnSorter
 
         ' Determine whether the column is the same as the last column clicked.
         myListView = CType(sender, ListView)
-        myListViewColumnSorter = CType(myListView.ListViewItemSorter, ListViewColumnSorter)
+        ' The handler belongs to this sorter, which is read here even while SuspendSort has
+        ' detached it from the list.
+        myListViewColumnSorter = Me
 
         ' Clicking the sorted column again toggles direction. From None, the first click gives
         ' Ascending.

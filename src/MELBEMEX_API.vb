@@ -1058,7 +1058,8 @@ Public NotInheritable Class MELBEMEX_API
         Dim DbasePath As String = MELBEMEX_API.VerifyPath(DatabasePath)
 
         ' Ensure the "log" directory exists for storing log files.
-        If Not IO.Directory.Exists(LogF) Then IO.Directory.CreateDirectory(LogF)
+        ' An empty log path is passed on as " ", and no folder is made for it.
+        If LogF <> " " AndAlso Not IO.Directory.Exists(LogF) Then IO.Directory.CreateDirectory(LogF)
         Dim AppN As Integer = 34236519
         ErrFlag = -100
 
@@ -1248,7 +1249,7 @@ Public NotInheritable Class MELBEMEX_API
                 Case Status.Absent
                     Desc = "Absent"
                 Case Else
-
+                    Desc = Phase.Status.ToString()
             End Select
             ' Status and gap count are sent for every phase whatever its status; the Select above
             ' only chooses the log text.
@@ -1276,7 +1277,7 @@ Public NotInheritable Class MELBEMEX_API
                 Case Status.Absent
                     Desc = "Absent"
                 Case Else
-
+                    Desc = Substance.Status.ToString()
             End Select
             Call MELBEMEX_API.SetSubstanceStatus(Substance.InitNumber, Substance.Status)
             If WriteToLog Then

@@ -231,6 +231,8 @@ Partial Public NotInheritable Class MPIForm
     Private Sub TemperatureTextBox_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Dim txt As TextBox = CType(sender, TextBox)
         Dim unichar As String
+        ' In fixed-enthalpy mode the low box holds an enthalpy, which has no minimum.
+        Dim CheckMin As Boolean = Not (txt.Equals(txtCalcSteppedTempLow) And radCalcTypeFixedEnthalpy.Checked)
         If txt.Equals(txtCalcSteppedTempLow) Or txt.Equals(txtCalcSteppedTempHigh) Then
             unichar = cmbCalcSteppedTempUnit.SelectedItem.ToString
         ElseIf txt.Equals(txtCalcMappedTempLow) Or txt.Equals(txtCalcMappedTempHigh) Then
@@ -243,16 +245,16 @@ Partial Public NotInheritable Class MPIForm
         Select Case unichar
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Kelvin)
                 'Min K 
-                ValidateTextBoxAsNumeric(txt, 300, True, 0.01)
+                ValidateTextBoxAsNumeric(txt, 300, CheckMin, 0.01)
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Celsius)
                 'min K = -273.14 C 
-                ValidateTextBoxAsNumeric(txt, 25, True, -273.14)
+                ValidateTextBoxAsNumeric(txt, 25, CheckMin, -273.14)
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Fahrenheit)
                 'min K = 9/5*-273.14 + 32 = -459.67
-                ValidateTextBoxAsNumeric(txt, 80, True, -459.66)
+                ValidateTextBoxAsNumeric(txt, 80, CheckMin, -459.66)
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Rankine)
                 'min K = 5/9*-459.67 = 
-                ValidateTextBoxAsNumeric(txt, 535, True, 0.01)
+                ValidateTextBoxAsNumeric(txt, 535, CheckMin, 0.01)
         End Select
     End Sub
     Private Sub PressureTextBox_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
@@ -547,7 +549,8 @@ Partial Public NotInheritable Class MPIForm
         DLLFuncs.STEP_TEMPERATURE(MinTemp, MaxTemp, TempStep)
 
         'Do the calculations
-        Dim nsteps As Integer = CInt((MaxTemp - MinTemp) / TempStep + 1.0E-7)
+        ' Equal low and high temperatures give a zero step and a single point.
+        Dim nsteps As Integer = If(TempStep = 0, 0, CInt((MaxTemp - MinTemp) / TempStep + 1.0E-7))
 
         Dim tget As New SteppedTempData()
         tget.TempMin = MinTemp

@@ -185,7 +185,9 @@ Partial Public NotInheritable Class MPIForm
 
         End If
 
-        If MELBEMEX_API.DLLFuncs.TOTAL_ERRORS > 0 Then
+        If e.Error IsNot Nothing Then
+            SteppedCalcProgress.lstMessages.Items.Add("Calculation stopped by an error: " & e.Error.Message)
+        ElseIf MELBEMEX_API.DLLFuncs.TOTAL_ERRORS > 0 Then
             SteppedCalcProgress.lstMessages.Items.Add("Calculation completed with warnings and errors.")
             Dim Errors As String() = MELBEMEX_API.GetErrors()
             For i As Integer = 0 To Errors.Length - 1
@@ -635,8 +637,8 @@ Partial Public NotInheritable Class MPIForm
 
     End Sub
     ''' <summary>
-    ''' Runs for both finished and aborted runs. StopCalculation alone decides which title and log
-    ''' line are written.
+    ''' Runs for finished, aborted and failed runs. A worker error, then StopCalculation, decides
+    ''' which title and log line are written.
     ''' </summary>
     Private Sub CalcThread_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles MappedCalcThread.RunWorkerCompleted
 
@@ -647,7 +649,11 @@ Partial Public NotInheritable Class MPIForm
         TabControl.Enabled = True
 
         MELBEMEX_API.DLLFuncs.INIT_ERROR()
-        If StopCalculation Then
+        If e.Error IsNot Nothing Then
+            Isopleth.Text = "Isopleth - Stopped by an error"
+            MELBEMEX_API.WriteToLog("Isopleth calculation stopped by an error: " & e.Error.Message, False)
+            MELBEMEX_API.WriteToLog("", False)
+        ElseIf StopCalculation Then
             Isopleth.Text = "Isopleth - Finished (aborted early by user)"
             MELBEMEX_API.WriteToLog("Isopleth calculation aborted by user", False)
             MELBEMEX_API.WriteToLog("", False)
@@ -785,7 +791,7 @@ Partial Public NotInheritable Class MPIForm
 
             Case AddPointCode.GeneralPoint
                 Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, X_Internal)
-                Isopleth.Refresh()
+                Isopleth.Invoke(New MethodInvoker(AddressOf Isopleth.Refresh))
 
             Case AddPointCode.NewSection
                 Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, X_Internal)
@@ -793,7 +799,7 @@ Partial Public NotInheritable Class MPIForm
             Case AddPointCode.SinglePoint
                 Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, X_Internal)
                 Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, X_Internal)
-                Isopleth.Refresh()
+                Isopleth.Invoke(New MethodInvoker(AddressOf Isopleth.Refresh))
 
         End Select
         LastX = x
@@ -845,8 +851,8 @@ Partial Public NotInheritable Class MPIForm
         melbemex_cmd.StartInfo.WorkingDirectory = dirName
         melbemex_cmd.StartInfo.CreateNoWindow = True
         melbemex_cmd.StartInfo.UseShellExecute = False
-        melbemex_cmd.StartInfo.RedirectStandardOutput = True
-        melbemex_cmd.StartInfo.RedirectStandardError = True
+        melbemex_cmd.StartInfo.RedirectStandardOutput = False
+        melbemex_cmd.StartInfo.RedirectStandardError = False
 
         Try
             melbemex_cmd.Start()

@@ -110,9 +110,12 @@ Public NotInheritable Class MagnifierForm
     End Sub
 
     Private Sub MagnifierForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Me.Hide()
-        ' Cancelling keeps the shared instance from being disposed.
-        e.Cancel = True
+        ' Cancelling keeps the shared instance from being disposed. An exit or shutdown is not
+        ' cancelled.
+        If e.CloseReason = CloseReason.UserClosing Then
+            Me.Hide()
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub mnuContextClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuContextClose.Click

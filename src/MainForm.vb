@@ -331,9 +331,11 @@ Public Class MainForm
                             .SaveAsBitmap(dlg.FileName, ImageFormat.Bmp, Settings.BitmapWidth)
                     End Select
 
-                    ' SaveAsMetafile changes the extension, so we need to change it back for caption purposes
-                    .FileName = Path.ChangeExtension(dlg.FileName, ".mta")
-                    .SetCaption()
+                    ' Only a metafile save names the window after the saved file.
+                    If dlg.FilterIndex = 1 Then
+                        .FileName = Path.ChangeExtension(dlg.FileName, ".mta")
+                        .SetCaption()
+                    End If
                 End If
             End With
         ElseIf TypeOf (ActiveMdiChild) Is StatMechForm Then
@@ -548,6 +550,7 @@ Public Class MainForm
     Private Sub HelpAboutMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpAbout.Click
         Dim aboutform As New AboutForm
         aboutform.ShowDialog(Me)
+        aboutform.Dispose()
     End Sub
 
 #End Region

@@ -71,6 +71,7 @@ Public Class MelbemexCmdProcess
             melbemex_cmd.Start()
             ' Blocks the calling thread with no timeout; errors below are shown, not rethrown.
             melbemex_cmd.WaitForExit()        ' Waits here for the process to exit.
+            melbemex_cmd.Close()
         Catch ex As System.ComponentModel.Win32Exception
             Const FileNotFound as Integer = 2
             If ex.NativeErrorCode = FileNotFound Then

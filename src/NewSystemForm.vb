@@ -147,6 +147,8 @@ Public Class NewSystemForm
         If txtNewSystemName.Text = "" Then
             txtSearchStatus.Text = ""
             butContinue.Enabled = False
+            ' Records the empty name, or marks a running search's result as out of date.
+            DoSystemSearch()
         Else
             DoSystemSearch()
         End If
@@ -589,8 +591,6 @@ Public Class NewSystemForm
 
         ' Only proceed if the system or the search list has changed
         If Not (newsys.ToString() = CurrentSearchSystem And txtSearchList.Text = CurrentSearchDatabases) Then
-            SetDatabasesToSearch()
-
             ' A BackgroundWorker cannot run twice at once, so the search is flagged as pending
             ' instead.
             If BackgroundWorker1.IsBusy Then
@@ -606,6 +606,8 @@ Public Class NewSystemForm
                 txtSearchStatus.Text = "Searching..."
                 lstUnaries.Items.Clear()
                 butContinue.Enabled = False
+                ' The chosen databases are set only here, never while a search is using them.
+                SetDatabasesToSearch()
                 BackgroundWorker1.RunWorkerAsync(newsys)
             End If
         End If

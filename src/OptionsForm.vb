@@ -103,7 +103,7 @@ Public Class OptionsForm
         With txtGraphicsDefaultWidth
             ' An invalid or out-of-range width is not saved; the box reverts to the stored value
             ' instead.
-            If IsNumeric(.Text) AndAlso CInt(.Text) >= 400 And CInt(.Text) <= 1100 Then
+            If IsNumeric(.Text) AndAlso CInt(.Text) >= 400 AndAlso CInt(.Text) <= 1100 Then
                 Settings.GraphicsDefaultWidth = CInt(.Text)
             Else
                 .Text = Settings.GraphicsDefaultWidth.ToString
@@ -111,7 +111,7 @@ Public Class OptionsForm
         End With
 
         With txtGraphicsBitmapWidth
-            If IsNumeric(.Text) AndAlso CInt(.Text) >= 200 And CInt(.Text) <= 5000 Then
+            If IsNumeric(.Text) AndAlso CInt(.Text) >= 200 AndAlso CInt(.Text) <= 5000 Then
                 Settings.BitmapWidth = CInt(.Text)
             Else
                 .Text = Settings.BitmapWidth.ToString

@@ -60,7 +60,7 @@ Public Class Component
                 Return _phase_list(_reference - 1).Name
             ElseIf _reference = 0 Then
                 Return "Default"
-            ElseIf _reference < 0 And _reference > -_phase_list.InitNumber Then
+            ElseIf _reference < 0 And _reference >= -_phase_list.InitNumber Then
                 Return _phase_list(-_reference - 1).Name & " at equilibrium"
             Else
                 Return _reference.ToString

@@ -36,7 +36,12 @@ Public NotInheritable Class TempFiles
         Dim TempPath = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "melbemex")
         Directory.CreateDirectory(TempPath)
         ' Ext is appended as is, so it must include the dot, e.g. ".gph" rather than "gph".
-        Return IO.Path.Combine(TempPath, Now.Ticks.ToString & ext)
+        ' A name already handed out or on disk is not reused; the tick count is raised instead.
+        Dim ticks As Long = Now.Ticks
+        Do While List.Contains(IO.Path.Combine(TempPath, ticks.ToString & ext)) OrElse File.Exists(IO.Path.Combine(TempPath, ticks.ToString & ext))
+            ticks += 1
+        Loop
+        Return IO.Path.Combine(TempPath, ticks.ToString & ext)
     End Function
 
     Sub Remove(ByVal index As Integer)

@@ -33,11 +33,10 @@ Module Win32
             With mmi
                 .ptMinTrackSize.x = fm.MinimumSize.Width
                 .ptMinTrackSize.y = fm.MinimumSize.Height
-                ' A MaximumSize of 0,0 means no limit, so the system maximum stays.
-                If Not (fm.MaximumSize.Width = 0 And fm.MaximumSize.Height = 0) Then
-                    .ptMaxTrackSize.x = fm.MaximumSize.Width
-                    .ptMaxTrackSize.y = fm.MaximumSize.Height
-                End If
+                ' A zero MaximumSize width or height means no limit that way, so the system
+                ' maximum stays.
+                If fm.MaximumSize.Width <> 0 Then .ptMaxTrackSize.x = fm.MaximumSize.Width
+                If fm.MaximumSize.Height <> 0 Then .ptMaxTrackSize.y = fm.MaximumSize.Height
             End With
             ' Without writing back into the buffer, the edits are lost.
             Marshal.StructureToPtr(mmi, m.LParam, True)

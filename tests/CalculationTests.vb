@@ -84,6 +84,10 @@ Public Class CalculationTests
         Assert.Contains("Temperature", ordinates)
         Assert.DoesNotContain("Volume", ordinates)
         Assert.DoesNotContain("Viscosity", ordinates)
+        ' Equal low and high temperatures give a single row.
+        FindControl(mpi, "txtCalcSteppedTempHigh").Text = "300"
+        Assert.Contains("no warnings or errors", Messages(Calculate(mpi, "radCalcTypeSteppedTemp", 10)))
+        Assert.Single(Rows(gph))
     End Sub
 
     <Fact>
@@ -106,6 +110,12 @@ Public Class CalculationTests
         Assert.DoesNotContain("Temperature", ordinates)
         Assert.DoesNotContain("Heat Capacity", ordinates)
         Assert.Contains("Enthalpy", ordinates)
+        ' In fixed-enthalpy mode the box holds an enthalpy, and a negative one is kept.
+        CType(FindControl(mpi, "radCalcTypeFixedEnthalpy"), RadioButton).Checked = True
+        Dim box As Control = FindControl(mpi, "txtCalcSteppedTempLow")
+        box.Text = "-5000"
+        GetType(Control).GetMethod("OnValidating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New ComponentModel.CancelEventArgs()})
+        Assert.Equal("-5000", box.Text)
     End Sub
 
     <Fact>

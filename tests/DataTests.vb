@@ -138,6 +138,11 @@ Public Class DataTests
         Search(dlg, "fe")
         Assert.Equal("4 Phases : 4 Unaries : 7 Ex System Unaries", FindControl(dlg, "txtSearchStatus").Text)
         Assert.True(FindControl(dlg, "butContinue").Enabled)
+        ' Cleared and typed again, the same name is searched again.
+        FindControl(dlg, "txtNewSystemName").Text = ""
+        Assert.False(FindControl(dlg, "butContinue").Enabled)
+        Search(dlg, "fe")
+        Assert.True(FindControl(dlg, "butContinue").Enabled)
         dlg.Dispose()
     End Sub
 

@@ -83,8 +83,10 @@ Public Class GraphicsTests
         ' Wrong field counts and non-numbers are ignored without a message; a sized SYMBOLS_START turns symbols on.
         Assert.Equal(2, Parsed("MAP 0 1 0" & vbLf & "XMIN a" & vbLf & "SYMBOLS_START A" & vbLf & "1 1" & vbLf & "SYMBOLS_START B 0.5" & vbLf & "1 1" & vbLf & "2 2", message))
         Assert.Null(message)
-        Assert.Equal(0, Parsed("SYMBOL A x 0.5 0.5", message))
-        Assert.Contains("Parameter conversion error loading metafile." & vbCrLf & "SYMBOL A x 0.5 0.5", message)
+        Assert.Equal(1, Parsed("SYMBOL A x 0.5 0.5" & vbLf & "SYMBOL A 0.5 0.5 0.5", message))
+        Assert.Null(message)
+        Assert.Equal(0, Parsed("LINE_START x", message))
+        Assert.Contains("Parameter conversion error loading metafile." & vbCrLf & "LINE_START x", message)
         Assert.Equal(1, Parsed("PSPACE 0 1 0 1" & vbLf & "NXTIC 1e12" & vbLf & "AXIS", message))
         Assert.Contains("Error loading metafile.", message)
         Dim g As New GraphicsForm(Path.Combine(NewTempFolder(), "none.mta"))
@@ -119,6 +121,38 @@ Public Class GraphicsTests
     End Sub
 
     <Fact>
+    Public Sub ALineAfterALogoAndTheLastSpacedTickStayInPlace()
+        Dim folder As String = NewTempFolder()
+        Dim render = Function(lines As String()) As Bitmap
+                         Dim file As String = Path.Combine(folder, Guid.NewGuid().ToString("N") & ".mta")
+                         IO.File.WriteAllLines(file, lines)
+                         Dim g As New GraphicsForm(file)
+                         g.LoadMetafile()
+                         Dim b As New Bitmap(1300, 1000)
+                         Using gr As Graphics = Graphics.FromImage(b)
+                             gr.Clear(Color.White)
+                             g.DrawGraphics(gr, 0, 0, 1300, 1000)
+                         End Using
+                         Return b
+                     End Function
+        ' The logo's own scale ends with it, so the line below it is drawn as without the logo.
+        Dim withLogo As Bitmap = render({"LOGO 1 0.8 0.2", "POSITN 0.1 0.1", "JOIN 0.6 0.1"})
+        Dim alone As Bitmap = render({"POSITN 0.1 0.1", "JOIN 0.6 0.1"})
+        For x As Integer = 0 To 1299 Step 2
+            For y As Integer = 500 To 999 Step 2
+                Assert.Equal(alone.GetPixel(x, y), withLogo.GetPixel(x, y))
+            Next
+        Next
+        ' X ticks every 2 on 0 to 9.9: none is drawn past the box's right edge at 1.2 (pixel 1200).
+        Dim axis As Bitmap = render({"PSPACE 0.1 1.2 0.1 0.9", "XMIN 0", "XMAX 9.9", "YMIN 0", "YMAX 1", "NXTIC 0", "XTIC 2", "AXIS"})
+        For x As Integer = 1204 To 1299
+            For y As Integer = 0 To 97
+                Assert.True(axis.GetPixel(x, y).GetBrightness() > 0.5, x & "," & y)
+            Next
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SaveAsMetafileReopensAndBitmapsHaveTheSetWidth()
         Dim main As MainForm = NewMainForm()
         Dim g As GraphicsForm = main.LoadMetafile(DataFile("sample1.mta"))
@@ -131,6 +165,13 @@ Public Class GraphicsTests
         Dim original As GraphicsForm = main.LoadMetafile(polygons)
         original.SaveAsMetafile(Path.Combine(folder, "resaved.mta"))
         original.SaveAsBitmap(Path.Combine(folder, "before.bmp"), ImageFormat.Bmp, 650)
+        main.LoadMetafile(Path.Combine(folder, "resaved.mta")).SaveAsBitmap(Path.Combine(folder, "after.bmp"), ImageFormat.Bmp, 650)
+        Assert.Equal(File.ReadAllBytes(Path.Combine(folder, "before.bmp")), File.ReadAllBytes(Path.Combine(folder, "after.bmp")))
+        ' An axis with X ticks by spacing and a Y tick count reopens the same.
+        Dim ticks As String = Path.Combine(folder, "ticks.mta")
+        File.WriteAllLines(ticks, {"XMIN 0", "XMAX 1", "YMIN 0", "YMAX 1", "NXTIC 0", "NYTIC 2", "XTIC 0.1", "AXIS"})
+        main.LoadMetafile(ticks).SaveAsBitmap(Path.Combine(folder, "before.bmp"), ImageFormat.Bmp, 650)
+        main.LoadMetafile(ticks).SaveAsMetafile(Path.Combine(folder, "resaved.mta"))
         main.LoadMetafile(Path.Combine(folder, "resaved.mta")).SaveAsBitmap(Path.Combine(folder, "after.bmp"), ImageFormat.Bmp, 650)
         Assert.Equal(File.ReadAllBytes(Path.Combine(folder, "before.bmp")), File.ReadAllBytes(Path.Combine(folder, "after.bmp")))
         Settings.BitmapWidth = 650
@@ -209,6 +250,10 @@ Public Class GraphicsTests
         ' Reload File reads the changed file again.
         IO.File.AppendAllText(file, "CLIPON" & vbLf & "CLIPOFF" & vbLf)
         menu("mnuContextReload").PerformClick()
+        Assert.Equal(26, g.NumberOfMetafileObjects)
+        ' A deleted file leaves the graph as it is.
+        IO.File.Delete(file)
+        Assert.Contains("could not be found", WithDialogsClosed(Sub() menu("mnuContextReload").PerformClick()))
         Assert.Equal(26, g.NumberOfMetafileObjects)
         main.Dispose()
     End Sub

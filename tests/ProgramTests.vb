@@ -56,6 +56,12 @@ Public Class ProgramTests
         Assert.Equal(800, Settings.BitmapWidth)
         Assert.Equal(100, Settings.SystemResize)
         Assert.Equal(Units.Temperature.Unit.Celsius, Settings.TempUnitDefault)
+        ' Text that is not a number reverts too.
+        FindControl(dlg, "txtGraphicsDefaultWidth").Text = "abc"
+        FindControl(dlg, "txtGraphicsBitmapWidth").Text = ""
+        dlg.SaveOptions()
+        Assert.Equal("1000", FindControl(dlg, "txtGraphicsDefaultWidth").Text)
+        Assert.Equal("800", FindControl(dlg, "txtGraphicsBitmapWidth").Text)
         dlg.Close()
         main.Dispose()
     End Sub
