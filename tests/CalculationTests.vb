@@ -67,10 +67,14 @@ Public Class CalculationTests
     <Fact>
     Public Sub SteppedTemperatureRunStoresOneRowAStepAndLoadResultOpensTheGph()
         Dim mpi As MPIForm = OpenMpi("fecr.mpi")
+        Dim gph As String = Path.ChangeExtension(mpi.FileName, ".gph")
         FindControl(mpi, "txtCalcSteppedTempLow").Text = "300"
+        ' Equal low and high temperatures give a single row.
+        FindControl(mpi, "txtCalcSteppedTempHigh").Text = "300"
+        Assert.Contains("no warnings or errors", Messages(Calculate(mpi, "radCalcTypeSteppedTemp", 10)))
+        Assert.Single(Rows(gph))
         FindControl(mpi, "txtCalcSteppedTempHigh").Text = "2000"
         Dim progress As SteppedCalcProgressForm = Calculate(mpi, "radCalcTypeSteppedTemp", 10)
-        Dim gph As String = Path.ChangeExtension(mpi.FileName, ".gph")
         Assert.Equal("Plot file: " & gph & vbLf & "Calculation completed with no warnings or errors.", Messages(progress))
         ' store_plot(1) to store_plot(N + 1): one row for each of the 11 temperatures, 300 K to 2000 K.
         Dim r As String()() = Rows(gph)
@@ -84,10 +88,6 @@ Public Class CalculationTests
         Assert.Contains("Temperature", ordinates)
         Assert.DoesNotContain("Volume", ordinates)
         Assert.DoesNotContain("Viscosity", ordinates)
-        ' Equal low and high temperatures give a single row.
-        FindControl(mpi, "txtCalcSteppedTempHigh").Text = "300"
-        Assert.Contains("no warnings or errors", Messages(Calculate(mpi, "radCalcTypeSteppedTemp", 10)))
-        Assert.Single(Rows(gph))
     End Sub
 
     <Fact>
