@@ -147,11 +147,9 @@ Public Class NewSystemForm
         If txtNewSystemName.Text = "" Then
             txtSearchStatus.Text = ""
             butContinue.Enabled = False
-            ' Records the empty name, or marks a running search's result as out of date.
-            DoSystemSearch()
-        Else
-            DoSystemSearch()
         End If
+        ' An empty name is recorded too, or marks a running search's result as out of date.
+        DoSystemSearch()
     End Sub
 
     ' Resize last column

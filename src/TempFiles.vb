@@ -38,10 +38,12 @@ Public NotInheritable Class TempFiles
         ' Ext is appended as is, so it must include the dot, e.g. ".gph" rather than "gph".
         ' A name already handed out or on disk is not reused; the tick count is raised instead.
         Dim ticks As Long = Now.Ticks
-        Do While List.Contains(IO.Path.Combine(TempPath, ticks.ToString & ext)) OrElse File.Exists(IO.Path.Combine(TempPath, ticks.ToString & ext))
+        Dim TmpFileName As String = IO.Path.Combine(TempPath, ticks.ToString & ext)
+        Do While List.Contains(TmpFileName) OrElse File.Exists(TmpFileName)
             ticks += 1
+            TmpFileName = IO.Path.Combine(TempPath, ticks.ToString & ext)
         Loop
-        Return IO.Path.Combine(TempPath, ticks.ToString & ext)
+        Return TmpFileName
     End Function
 
     Sub Remove(ByVal index As Integer)
