@@ -590,7 +590,7 @@ EXPORT void mt_add_chosen_dbase_num(int *DBNum, int *Position, int *ErrFlag)
 EXPORT void mt_search_for_system(char *SystemName, int SystemNameLen, int *ErrPos, int *ErrFlag)
 {
     char name[512], *tok[MAXC + 1], key[512], oldnames[MAXPH + 1][NL];
-    int ntok = 0, i, j, k, e = 0, epos = 0, oldmisc[MAXPH + 1], noldph = nph, dbi, db;
+    int ntok = 0, i, j, k, e = 0, epos = 0, oldmisc[MAXPH + 1], noldph = nph, dbi;
     char *p, *q;
     LOCK; ensure_dbs();
     for (i = 1; i <= nph; i++) { copyn(oldnames[i], phs[i].name, NL); oldmisc[i] = phs[i].misc; }
@@ -648,7 +648,7 @@ EXPORT void mt_search_for_system(char *SystemName, int SystemNameLen, int *ErrPo
         key[0] = 0;
         for (k = 1; k <= nc; k++) { strncat(key, comps[k].name, 40); strcat(key, ","); }
         for (dbi = 0; dbi < nchosen && strlen(key) < 480; dbi++) {
-            db = chosen[dbi]; snprintf(key + strlen(key), 12, "#%d", db);
+            snprintf(key + strlen(key), 12, "#%d", chosen[dbi]);
         }
         if (!strcmp(key, last_key))
             for (i = 1; i <= noldph; i++) if ((k = phase_index(oldnames[i])) > 0) phs[k].misc = oldmisc[i];
