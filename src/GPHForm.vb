@@ -545,7 +545,7 @@ Public Class GPHForm
 
         ' The macro must be complete and closed before the process starts, which reads it by the
         ' relative name start.mac.
-        Using sw2 As New StreamWriter(Path.Combine(tempDir, "start.mac"))
+        Using sw As New StreamWriter(Path.Combine(tempDir, "start.mac"))
 
             ' The macro names the file without a path and the process runs in tempDir, so the copy
             ' must sit beside start.mac.
@@ -555,44 +555,44 @@ Public Class GPHForm
             File.Delete(Path.Combine(tempDir, "diagram.mta"))
 
             'No ternary plots
-            sw2.WriteLine("[TER=NONE")
+            sw.WriteLine("[TER=NONE")
 
             'No hcp file
-            sw2.WriteLine("[HCPY=NONE")
-            sw2.WriteLine("MULTIPHASE")
+            sw.WriteLine("[HCPY=NONE")
+            sw.WriteLine("MULTIPHASE")
 
             'Plot abscissa and ordinate
-            sw2.WriteLine("PLOT FILE '" & Path.GetFileName(gph_name) & "' !")
+            sw.WriteLine("PLOT FILE '" & Path.GetFileName(gph_name) & "' !")
             ' For example, "ABSCISSA MASS COMPONENT(name) !".
             Dim AbscissaCommand As String = CreateAbscissaCommand()
-            sw2.WriteLine(AbscissaCommand)
-            If chkAbscissaLog.Checked Then sw2.WriteLine("ABSCISSA LOG YES !")
-            If chkAbscissaReciprocal.Checked Then sw2.WriteLine("ABSCISSA RECIPROCAL YES !")
-            If Not chkAbscissaLimitAuto.Checked Then sw2.WriteLine("ABSCISSA LIMITS " & txtAbscissaLimitMin.Text & " " & txtAbscissaLimitMax.Text & " !")
+            sw.WriteLine(AbscissaCommand)
+            If chkAbscissaLog.Checked Then sw.WriteLine("ABSCISSA LOG YES !")
+            If chkAbscissaReciprocal.Checked Then sw.WriteLine("ABSCISSA RECIPROCAL YES !")
+            If Not chkAbscissaLimitAuto.Checked Then sw.WriteLine("ABSCISSA LIMITS " & txtAbscissaLimitMin.Text & " " & txtAbscissaLimitMax.Text & " !")
             Dim OrdinateCommand As String = CreateOrdinateCommand()
-            sw2.WriteLine(OrdinateCommand)
-            If chkOrdinateLog.Checked Then sw2.WriteLine("ORDINATE LOG YES !")
-            If chkOrdinateReciprocal.Checked Then sw2.WriteLine("ORDINATE RECIPROCAL YES !")
-            If Not chkOrdinateLimitAuto.Checked Then sw2.WriteLine("ORDINATE LIMITS " & txtOrdinateLimitMin.Text & " " & txtOrdinateLimitMax.Text & " !")
-            If txtGraphTitle.Text <> "" Then sw2.WriteLine("PLOT TITLE '" & txtGraphTitle.Text & "' !")
+            sw.WriteLine(OrdinateCommand)
+            If chkOrdinateLog.Checked Then sw.WriteLine("ORDINATE LOG YES !")
+            If chkOrdinateReciprocal.Checked Then sw.WriteLine("ORDINATE RECIPROCAL YES !")
+            If Not chkOrdinateLimitAuto.Checked Then sw.WriteLine("ORDINATE LIMITS " & txtOrdinateLimitMin.Text & " " & txtOrdinateLimitMax.Text & " !")
+            If txtGraphTitle.Text <> "" Then sw.WriteLine("PLOT TITLE '" & txtGraphTitle.Text & "' !")
             Dim tempUnits As Units.Temperature.Unit = Units.Temperature.FromShortName(cmbTempUnit.SelectedItem.ToString)
-            sw2.WriteLine("UNITS TEMPERATURE " & Units.Temperature.Name(tempUnits).ToUpper & " !")
+            sw.WriteLine("UNITS TEMPERATURE " & Units.Temperature.Name(tempUnits).ToUpper & " !")
             Dim pressureUnits As Units.Pressure.Unit = Units.Pressure.FromShortName(cmbPressureUnit.SelectedItem.ToString)
-            sw2.WriteLine("UNITS PRESSURE " & Units.Pressure.Name(pressureUnits).ToUpper & " !")
+            sw.WriteLine("UNITS PRESSURE " & Units.Pressure.Name(pressureUnits).ToUpper & " !")
 
             If plot Then
                 ' Both branches write to diagram.mta. For tabulation that file holds the table and
                 ' is copied under the name picked in the save dialog.
-                sw2.WriteLine("[METAFILE=diagram.mta")
-                sw2.WriteLine("PLOT GO")
+                sw.WriteLine("[METAFILE=diagram.mta")
+                sw.WriteLine("PLOT GO")
             Else
-                sw2.WriteLine("[STUDIO_GTB_FILENAME=diagram.mta")
-                sw2.WriteLine("PLOT TAB SPREADSHEET !")
+                sw.WriteLine("[STUDIO_GTB_FILENAME=diagram.mta")
+                sw.WriteLine("PLOT TAB SPREADSHEET !")
             End If
 
-            sw2.WriteLine("RETURN")
-            sw2.WriteLine("EXIT")
-            sw2.Close()
+            sw.WriteLine("RETURN")
+            sw.WriteLine("EXIT")
+            sw.Close()
         End Using
 
         '''''''''''''''''''''''''''''''''''''''''''
@@ -627,10 +627,10 @@ Public Class GPHForm
                 Dim FileNameWithoutExtension As String = IO.Path.GetFileNameWithoutExtension(orig_gph_name)
                 ' GetDirectoryName already includes the root, and Path.Combine returns its second
                 ' argument when that is rooted. So C:\data\run.gph gives C:\data.
-                Dim Path As String = IO.Path.Combine(IO.Path.GetPathRoot(orig_gph_name), IO.Path.GetDirectoryName(orig_gph_name))
+                Dim initialDirectory As String = IO.Path.Combine(IO.Path.GetPathRoot(orig_gph_name), IO.Path.GetDirectoryName(orig_gph_name))
                 SaveFileDialog1.Filter = "Comma Separated Value File (*.csv)|*.csv|MELBEMEX Spreadsheet File (*.gtb)|*.gtb"
                 SaveFileDialog1.FileName = FileNameWithoutExtension
-                SaveFileDialog1.InitialDirectory = Path
+                SaveFileDialog1.InitialDirectory = initialDirectory
                 Dim sourcefilename As String = IO.Path.Combine(tempDir, "diagram.mta")
                 If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                     File.Copy(sourcefilename, SaveFileDialog1.FileName, True)
