@@ -1,8 +1,5 @@
 Public Class CalcResultForm
 
-    ''' <summary>
-    ''' butClose and RichTextBox1 exist only after InitializeComponent returns.
-    ''' </summary>
     Public Sub New()
 
         ' This call is required by the designer.
