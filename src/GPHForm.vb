@@ -194,14 +194,14 @@ Public Class GPHForm
         System.Array.Clear(abscissa_text, 0, abscissa_text.Length)
         ' Indices 0 to 3 follow the Abscissa enum (Def, Temperature, Mass, Amount). The chosen
         ' text is mapped back to the enum by IndexOf, so the order must match.
-        abscissa_text(0) = "Default variable"
-        abscissa_command(0, Value.Def) = "DEFAULT"
-        abscissa_text(1) = "Temperature"
-        abscissa_command(1, Value.System) = "TEMPERATURE SYSTEM"
-        abscissa_text(2) = "Mass"
-        abscissa_command(2, Value.Component) = "MASS COMPONENT"
-        abscissa_text(3) = "Amount"
-        abscissa_command(3, Value.Component) = "N COMPONENT"
+        abscissa_text(Abscissa.Def) = "Default variable"
+        abscissa_command(Abscissa.Def, Value.Def) = "DEFAULT"
+        abscissa_text(Abscissa.Temperature) = "Temperature"
+        abscissa_command(Abscissa.Temperature, Value.System) = "TEMPERATURE SYSTEM"
+        abscissa_text(Abscissa.Mass) = "Mass"
+        abscissa_command(Abscissa.Mass, Value.Component) = "MASS COMPONENT"
+        abscissa_text(Abscissa.Amount) = "Amount"
+        abscissa_command(Abscissa.Amount, Value.Component) = "N COMPONENT"
 
         'Populate arrays with ordinate options
         System.Array.Clear(ordinate_command, 0, ordinate_command.Length)
@@ -210,75 +210,73 @@ Public Class GPHForm
         ' IndexOf on the shown text gets that value back, so every text must be unique and sit at
         ' its enum position. Each row of ordinate_command is indexed by Value, and a cell left
         ' Nothing means that combination has no command.
-        ordinate_text(1) = "Amount"
-        ordinate_command(1, Value.ComponentsAll) = "N COMPONENT"
-        ordinate_command(1, Value.SubstancesAll) = "N SUBSTANCE"
-        ordinate_command(1, Value.Substance) = "N SUBSTANCE"
-        ordinate_command(1, Value.SubstancesInPhase) = "N SUBSTANCE"
-        ordinate_command(1, Value.PhasesAll) = "N PHASE"
-        ordinate_command(1, Value.Phase) = "N PHASE"
-        ordinate_text(0) = "Mass"
-        ordinate_command(0, Value.ComponentsAll) = "MASS COMPONENT"
-        ordinate_command(0, Value.SubstancesAll) = "MASS SUBSTANCE"
-        ordinate_command(0, Value.Substance) = "MASS SUBSTANCE"
-        ordinate_command(0, Value.SubstancesInPhase) = "MASS SUBSTANCE"
-        ordinate_command(0, Value.PhasesAll) = "MASS PHASE"
-        ordinate_command(0, Value.Phase) = "MASS PHASE"
-        ordinate_text(3) = "Amount fraction"
-        ordinate_command(3, Value.PhasesInSystem) = "N FRACTION_OF_PHASE"
-        ordinate_command(3, Value.ComponentsInPhase) = "COMPONENT_DIST MOLES_IN_PHASE"
-        ordinate_command(3, Value.ComponentsInWholePhase) = "COMPONENT_DIST MOLES_IN_PHASE"
-        ordinate_command(3, Value.SubstancesInPhase) = "X SUBSTANCE"
-        ordinate_command(3, Value.PartialPressureGas) = "PARTIAL_PRESSURE SUBSTANCE"
-        ordinate_text(2) = "Mass fraction"
-        ordinate_command(2, Value.PhasesInSystem) = "MASS FRACTION_OF_PHASE"
-        ordinate_command(2, Value.ComponentsInPhase) = "COMPONENT_DIST MASS_IN_PHASE"
-        ordinate_command(2, Value.ComponentsInWholePhase) = "COMPONENT_DIST MASS_IN_PHASE"
-        ordinate_command(2, Value.SubstancesInPhase) = "W SUBSTANCE"
-        ordinate_text(4) = "Enthalpy"
-        ordinate_command(4, Value.System) = "ENTHALPY SYSTEM"
-        ordinate_command(4, Value.LinearReference) = "ENTHALPY LINEAR"
-        ordinate_command(4, Value.PhasesAll) = "ENTHALPY PHASE"
-        ordinate_text(5) = "Heat Capacity"
-        ordinate_command(5, Value.System) = "HEAT_CAPACITY SYSTEM"
-        ordinate_text(6) = "Gibbs Energy"
-        ordinate_command(6, Value.System) = "GIBBS_ENERGY SYSTEM"
-        ordinate_command(6, Value.LinearReference) = "GIBBS_ENERGY LINEAR"
-        ordinate_command(6, Value.PhasesAll) = "GIBBS_ENERGY PHASE"
-        ordinate_text(7) = "Entropy"
-        ordinate_command(7, Value.System) = "ENTROPY SYSTEM"
-        ordinate_command(7, Value.LinearReference) = "ENTROPY LINEAR"
-        ordinate_command(7, Value.PhasesAll) = "ENTROPY PHASE"
-        ordinate_text(8) = "Chemical Potential"
-        ordinate_command(8, Value.ComponentsAll) = "CHEMICAL_POTENTIAL COMPONENT"
-        ordinate_text(9) = "Temperature"
-        ordinate_command(9, Value.System) = "TEMPERATURE SYSTEM"
-        ordinate_text(10) = "Pressure"
-        ordinate_command(10, Value.IdealGas) = "PRESSURE SYSTEM"
-        ordinate_text(11) = "Volume"
-        ordinate_command(11, Value.System) = "VOLUME SYSTEM"
-        ordinate_command(11, Value.PhasesAll) = "VOLUME PHASE"
-        ordinate_command(11, Value.Phase) = "VOLUME PHASE"
-        ordinate_text(12) = "Density"
-        ordinate_command(12, Value.System) = "DENSITY SYSTEM"
-        ordinate_command(12, Value.PhasesAll) = "DENSITY PHASE"
-        ordinate_command(12, Value.Phase) = "DENSITY PHASE"
-        ordinate_text(13) = "Viscosity"
-        ordinate_command(13, Value.PhasesAll) = "VISCOSITY PHASE"
-        ordinate_text(14) = "Component Distribution"
-        ordinate_command(14, Value.Component) = "COMPONENT_DIST COMPONENT"
-        ordinate_text(15) = "Activity"
-        ordinate_command(15, Value.ComponentsAll) = "COMPONENT_ACTIVITY COMPONENT"
-        ordinate_text(16) = "pH"
-        ordinate_command(16, Value.H_IonActivity) = "PH ACTIVITY"
-        ordinate_text(17) = "User Variable"
-        ordinate_command(17, Value.All) = "USER_VARIABLE ALL"
+        ordinate_text(Ordinate.Amount) = "Amount"
+        ordinate_command(Ordinate.Amount, Value.ComponentsAll) = "N COMPONENT"
+        ordinate_command(Ordinate.Amount, Value.SubstancesAll) = "N SUBSTANCE"
+        ordinate_command(Ordinate.Amount, Value.Substance) = "N SUBSTANCE"
+        ordinate_command(Ordinate.Amount, Value.SubstancesInPhase) = "N SUBSTANCE"
+        ordinate_command(Ordinate.Amount, Value.PhasesAll) = "N PHASE"
+        ordinate_command(Ordinate.Amount, Value.Phase) = "N PHASE"
+        ordinate_text(Ordinate.Mass) = "Mass"
+        ordinate_command(Ordinate.Mass, Value.ComponentsAll) = "MASS COMPONENT"
+        ordinate_command(Ordinate.Mass, Value.SubstancesAll) = "MASS SUBSTANCE"
+        ordinate_command(Ordinate.Mass, Value.Substance) = "MASS SUBSTANCE"
+        ordinate_command(Ordinate.Mass, Value.SubstancesInPhase) = "MASS SUBSTANCE"
+        ordinate_command(Ordinate.Mass, Value.PhasesAll) = "MASS PHASE"
+        ordinate_command(Ordinate.Mass, Value.Phase) = "MASS PHASE"
+        ordinate_text(Ordinate.AmountFraction) = "Amount fraction"
+        ordinate_command(Ordinate.AmountFraction, Value.PhasesInSystem) = "N FRACTION_OF_PHASE"
+        ordinate_command(Ordinate.AmountFraction, Value.ComponentsInPhase) = "COMPONENT_DIST MOLES_IN_PHASE"
+        ordinate_command(Ordinate.AmountFraction, Value.ComponentsInWholePhase) = "COMPONENT_DIST MOLES_IN_PHASE"
+        ordinate_command(Ordinate.AmountFraction, Value.SubstancesInPhase) = "X SUBSTANCE"
+        ordinate_command(Ordinate.AmountFraction, Value.PartialPressureGas) = "PARTIAL_PRESSURE SUBSTANCE"
+        ordinate_text(Ordinate.MassFraction) = "Mass fraction"
+        ordinate_command(Ordinate.MassFraction, Value.PhasesInSystem) = "MASS FRACTION_OF_PHASE"
+        ordinate_command(Ordinate.MassFraction, Value.ComponentsInPhase) = "COMPONENT_DIST MASS_IN_PHASE"
+        ordinate_command(Ordinate.MassFraction, Value.ComponentsInWholePhase) = "COMPONENT_DIST MASS_IN_PHASE"
+        ordinate_command(Ordinate.MassFraction, Value.SubstancesInPhase) = "W SUBSTANCE"
+        ordinate_text(Ordinate.Enthalpy) = "Enthalpy"
+        ordinate_command(Ordinate.Enthalpy, Value.System) = "ENTHALPY SYSTEM"
+        ordinate_command(Ordinate.Enthalpy, Value.LinearReference) = "ENTHALPY LINEAR"
+        ordinate_command(Ordinate.Enthalpy, Value.PhasesAll) = "ENTHALPY PHASE"
+        ordinate_text(Ordinate.HeatCapacity) = "Heat Capacity"
+        ordinate_command(Ordinate.HeatCapacity, Value.System) = "HEAT_CAPACITY SYSTEM"
+        ordinate_text(Ordinate.GibbsEnergy) = "Gibbs Energy"
+        ordinate_command(Ordinate.GibbsEnergy, Value.System) = "GIBBS_ENERGY SYSTEM"
+        ordinate_command(Ordinate.GibbsEnergy, Value.LinearReference) = "GIBBS_ENERGY LINEAR"
+        ordinate_command(Ordinate.GibbsEnergy, Value.PhasesAll) = "GIBBS_ENERGY PHASE"
+        ordinate_text(Ordinate.Entropy) = "Entropy"
+        ordinate_command(Ordinate.Entropy, Value.System) = "ENTROPY SYSTEM"
+        ordinate_command(Ordinate.Entropy, Value.LinearReference) = "ENTROPY LINEAR"
+        ordinate_command(Ordinate.Entropy, Value.PhasesAll) = "ENTROPY PHASE"
+        ordinate_text(Ordinate.ChemicalPotential) = "Chemical Potential"
+        ordinate_command(Ordinate.ChemicalPotential, Value.ComponentsAll) = "CHEMICAL_POTENTIAL COMPONENT"
+        ordinate_text(Ordinate.Temperature) = "Temperature"
+        ordinate_command(Ordinate.Temperature, Value.System) = "TEMPERATURE SYSTEM"
+        ordinate_text(Ordinate.Pressure) = "Pressure"
+        ordinate_command(Ordinate.Pressure, Value.IdealGas) = "PRESSURE SYSTEM"
+        ordinate_text(Ordinate.Volume) = "Volume"
+        ordinate_command(Ordinate.Volume, Value.System) = "VOLUME SYSTEM"
+        ordinate_command(Ordinate.Volume, Value.PhasesAll) = "VOLUME PHASE"
+        ordinate_command(Ordinate.Volume, Value.Phase) = "VOLUME PHASE"
+        ordinate_text(Ordinate.Density) = "Density"
+        ordinate_command(Ordinate.Density, Value.System) = "DENSITY SYSTEM"
+        ordinate_command(Ordinate.Density, Value.PhasesAll) = "DENSITY PHASE"
+        ordinate_command(Ordinate.Density, Value.Phase) = "DENSITY PHASE"
+        ordinate_text(Ordinate.Viscosity) = "Viscosity"
+        ordinate_command(Ordinate.Viscosity, Value.PhasesAll) = "VISCOSITY PHASE"
+        ordinate_text(Ordinate.ComponentDistribution) = "Component Distribution"
+        ordinate_command(Ordinate.ComponentDistribution, Value.Component) = "COMPONENT_DIST COMPONENT"
+        ordinate_text(Ordinate.ComponentActivity) = "Activity"
+        ordinate_command(Ordinate.ComponentActivity, Value.ComponentsAll) = "COMPONENT_ACTIVITY COMPONENT"
+        ordinate_text(Ordinate.pH) = "pH"
+        ordinate_command(Ordinate.pH, Value.H_IonActivity) = "PH ACTIVITY"
+        ordinate_text(Ordinate.UserVariable) = "User Variable"
+        ordinate_command(Ordinate.UserVariable, Value.All) = "USER_VARIABLE ALL"
 
         'Insert super short commands
-        value_text(17) = "Default"
-        ' The literal indices are Value.Def (17) and Value.All (20). If the Value enum is
-        ' reordered, these no longer match.
-        value_text(20) = "All"
+        value_text(Value.Def) = "Default"
+        value_text(Value.All) = "All"
 
         'Populate array with options for ordinate value menu
         value_text(Value.Component) = "Component"
@@ -547,7 +545,7 @@ Public Class GPHForm
 
         ' The macro must be complete and closed before the process starts, which reads it by the
         ' relative name start.mac.
-        Using sw2 As New StreamWriter(Path.Combine(tempDir, "start.mac"))
+        Using sw As New StreamWriter(Path.Combine(tempDir, "start.mac"))
 
             ' The macro names the file without a path and the process runs in tempDir, so the copy
             ' must sit beside start.mac.
@@ -557,44 +555,44 @@ Public Class GPHForm
             File.Delete(Path.Combine(tempDir, "diagram.mta"))
 
             'No ternary plots
-            sw2.WriteLine("[TER=NONE")
+            sw.WriteLine("[TER=NONE")
 
             'No hcp file
-            sw2.WriteLine("[HCPY=NONE")
-            sw2.WriteLine("MULTIPHASE")
+            sw.WriteLine("[HCPY=NONE")
+            sw.WriteLine("MULTIPHASE")
 
             'Plot abscissa and ordinate
-            sw2.WriteLine("PLOT FILE '" & Path.GetFileName(gph_name) & "' !")
+            sw.WriteLine("PLOT FILE '" & Path.GetFileName(gph_name) & "' !")
             ' For example, "ABSCISSA MASS COMPONENT(name) !".
             Dim AbscissaCommand As String = CreateAbscissaCommand()
-            sw2.WriteLine(AbscissaCommand)
-            If chkAbscissaLog.Checked Then sw2.WriteLine("ABSCISSA LOG YES !")
-            If chkAbscissaReciprocal.Checked Then sw2.WriteLine("ABSCISSA RECIPROCAL YES !")
-            If Not chkAbscissaLimitAuto.Checked Then sw2.WriteLine("ABSCISSA LIMITS " & txtAbscissaLimitMin.Text & " " & txtAbscissaLimitMax.Text & " !")
+            sw.WriteLine(AbscissaCommand)
+            If chkAbscissaLog.Checked Then sw.WriteLine("ABSCISSA LOG YES !")
+            If chkAbscissaReciprocal.Checked Then sw.WriteLine("ABSCISSA RECIPROCAL YES !")
+            If Not chkAbscissaLimitAuto.Checked Then sw.WriteLine("ABSCISSA LIMITS " & txtAbscissaLimitMin.Text & " " & txtAbscissaLimitMax.Text & " !")
             Dim OrdinateCommand As String = CreateOrdinateCommand()
-            sw2.WriteLine(OrdinateCommand)
-            If chkOrdinateLog.Checked Then sw2.WriteLine("ORDINATE LOG YES !")
-            If chkOrdinateReciprocal.Checked Then sw2.WriteLine("ORDINATE RECIPROCAL YES !")
-            If Not chkOrdinateLimitAuto.Checked Then sw2.WriteLine("ORDINATE LIMITS " & txtOrdinateLimitMin.Text & " " & txtOrdinateLimitMax.Text & " !")
-            If txtGraphTitle.Text <> "" Then sw2.WriteLine("PLOT TITLE '" & txtGraphTitle.Text & "' !")
+            sw.WriteLine(OrdinateCommand)
+            If chkOrdinateLog.Checked Then sw.WriteLine("ORDINATE LOG YES !")
+            If chkOrdinateReciprocal.Checked Then sw.WriteLine("ORDINATE RECIPROCAL YES !")
+            If Not chkOrdinateLimitAuto.Checked Then sw.WriteLine("ORDINATE LIMITS " & txtOrdinateLimitMin.Text & " " & txtOrdinateLimitMax.Text & " !")
+            If txtGraphTitle.Text <> "" Then sw.WriteLine("PLOT TITLE '" & txtGraphTitle.Text & "' !")
             Dim tempUnits As Units.Temperature.Unit = Units.Temperature.FromShortName(cmbTempUnit.SelectedItem.ToString)
-            sw2.WriteLine("UNITS TEMPERATURE " & Units.Temperature.Name(tempUnits).ToUpper & " !")
+            sw.WriteLine("UNITS TEMPERATURE " & Units.Temperature.Name(tempUnits).ToUpper & " !")
             Dim pressureUnits As Units.Pressure.Unit = Units.Pressure.FromShortName(cmbPressureUnit.SelectedItem.ToString)
-            sw2.WriteLine("UNITS PRESSURE " & Units.Pressure.Name(pressureUnits).ToUpper & " !")
+            sw.WriteLine("UNITS PRESSURE " & Units.Pressure.Name(pressureUnits).ToUpper & " !")
 
             If plot Then
                 ' Both branches write to diagram.mta. For tabulation that file holds the table and
                 ' is copied under the name picked in the save dialog.
-                sw2.WriteLine("[METAFILE=diagram.mta")
-                sw2.WriteLine("PLOT GO")
+                sw.WriteLine("[METAFILE=diagram.mta")
+                sw.WriteLine("PLOT GO")
             Else
-                sw2.WriteLine("[STUDIO_GTB_FILENAME=diagram.mta")
-                sw2.WriteLine("PLOT TAB SPREADSHEET !")
+                sw.WriteLine("[STUDIO_GTB_FILENAME=diagram.mta")
+                sw.WriteLine("PLOT TAB SPREADSHEET !")
             End If
 
-            sw2.WriteLine("RETURN")
-            sw2.WriteLine("EXIT")
-            sw2.Close()
+            sw.WriteLine("RETURN")
+            sw.WriteLine("EXIT")
+            sw.Close()
         End Using
 
         '''''''''''''''''''''''''''''''''''''''''''
@@ -629,10 +627,10 @@ Public Class GPHForm
                 Dim FileNameWithoutExtension As String = IO.Path.GetFileNameWithoutExtension(orig_gph_name)
                 ' GetDirectoryName already includes the root, and Path.Combine returns its second
                 ' argument when that is rooted. So C:\data\run.gph gives C:\data.
-                Dim Path As String = IO.Path.Combine(IO.Path.GetPathRoot(orig_gph_name), IO.Path.GetDirectoryName(orig_gph_name))
+                Dim initialDirectory As String = IO.Path.Combine(IO.Path.GetPathRoot(orig_gph_name), IO.Path.GetDirectoryName(orig_gph_name))
                 SaveFileDialog1.Filter = "Comma Separated Value File (*.csv)|*.csv|MELBEMEX Spreadsheet File (*.gtb)|*.gtb"
                 SaveFileDialog1.FileName = FileNameWithoutExtension
-                SaveFileDialog1.InitialDirectory = Path
+                SaveFileDialog1.InitialDirectory = initialDirectory
                 Dim sourcefilename As String = IO.Path.Combine(tempDir, "diagram.mta")
                 If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                     File.Copy(sourcefilename, SaveFileDialog1.FileName, True)
