@@ -69,13 +69,13 @@ Public NotInheritable Class Utils
 
     Shared Function IsUndefined(ByVal Value As Double) As Boolean
         ' -1234567 marks an undefined value. Only an exact match counts.
-        If Value = -1234567.0 Then Return True Else Return False
+        If Value = MELBEMEX_API.Undefined Then Return True Else Return False
     End Function
     Shared Function IsValidNumber(ByVal NumberString As String) As Boolean
         Dim Result As Boolean = False
         ' Rejects text that IsNumeric refuses, and the undefined marker. Parsing follows the
         ' current culture.
-        If IsNumeric(NumberString) AndAlso CDbl(NumberString) <> -1234567.0 Then Result = True
+        If IsNumeric(NumberString) AndAlso CDbl(NumberString) <> MELBEMEX_API.Undefined Then Result = True
         Return Result
     End Function
 
