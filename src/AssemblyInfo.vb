@@ -18,7 +18,7 @@ Public NotInheritable Class AssemblyInfo
 
     Public Shared ReadOnly Property VersionString() As String
         Get
-            Return "7.6"
+            Return MelbemexVersion.ProductVersion
         End Get
     End Property
 
@@ -26,20 +26,20 @@ Public NotInheritable Class AssemblyInfo
     ' This is to help identify whether a build is current or not.
     Public Shared ReadOnly Property BuildDate() As String
         Get
-            Return "2024-11-21"    '- yyyy-MM-dd
+            Return MelbemexVersion.BuildDate    '- yyyy-MM-dd
         End Get
     End Property
 
     Public Shared ReadOnly Property BuildTime() As String
         Get
-            Return "15:00"
+            Return MelbemexVersion.BuildTime
         End Get
     End Property
 
     ' BuildType should be updated to 1 in Release branch for now
     Public Shared ReadOnly Property BuildType() As Integer
         Get
-            Return 2
+            Return MelbemexVersion.BuildType
         End Get
     End Property
 
