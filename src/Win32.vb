@@ -22,7 +22,7 @@ Module Win32
 
     Declare Function OpenClipboard Lib "user32.dll" (ByVal hWnd As IntPtr) As Boolean
     Declare Function EmptyClipboard Lib "user32.dll" () As Boolean
-    Declare Function SetClipboardData Lib "user32.dll" (ByVal uFormat As Integer, ByVal hWnd As IntPtr) As IntPtr
+    Declare Function SetClipboardData Lib "user32.dll" (ByVal uFormat As Integer, ByVal hMem As IntPtr) As IntPtr
     Declare Function CloseClipboard Lib "user32.dll" () As Boolean
     Declare Function DeleteEnhMetaFile Lib "gdi32.dll" (ByVal hemfSrc As IntPtr) As Boolean
 
