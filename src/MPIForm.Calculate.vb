@@ -1,4 +1,3 @@
-Imports MTThermoDB
 Imports System.ComponentModel
 
 Partial Public NotInheritable Class MPIForm

@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports MELBEMEX.AssemblyInfo
-Imports MELBEMEX.MPI
 
 Partial Public NotInheritable Class MPIForm
     Inherits Form
