@@ -3,9 +3,6 @@ Imports System.ComponentModel
 Partial Public NotInheritable Class MPIForm
     Inherits System.Windows.Forms.Form
 
-    'Types for the substance and phase lists
-
-
     Private Sub UpdatePhaseLists()
         lstPhasesNormal.BeginUpdate()
         lstPhasesAbsent.BeginUpdate()
@@ -580,7 +577,6 @@ Partial Public NotInheritable Class MPIForm
         bw = CType(sender, BackgroundWorker)
         Dim args As SteppedTempData = CType(e.Argument, SteppedTempData)
         Dim Temp As Double
-        'Get the information from the form fields first
         Dim MinTemp As Double = args.TempMin
         Dim MaxTemp As Double = args.TempMax
         Dim StepTemp As Double = args.TempStep
