@@ -456,15 +456,13 @@ Partial Public NotInheritable Class MPIForm
         ' K, C, R and F. If the unit text matches none of them, SET_GPH_UNITS is not called.
         Select Case cmbCalcSteppedTempUnit.SelectedItem.ToString
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Kelvin)
-                res = 2
-                DLLFuncs.SET_GPH_UNITS(res, 1)
+                DLLFuncs.SET_GPH_UNITS(2, 1)
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Celsius)
                 'min K = -273.14 C
                 DLLFuncs.SET_GPH_UNITS(2, 2)
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Rankine)
                 'min K = 5/9*-459.67 =
-                res = 2
-                DLLFuncs.SET_GPH_UNITS(res, 3)
+                DLLFuncs.SET_GPH_UNITS(2, 3)
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Fahrenheit)
                 'min K = 9/5*-273.14 + 32 = -459.67
                 DLLFuncs.SET_GPH_UNITS(2, 4)
@@ -596,7 +594,7 @@ Partial Public NotInheritable Class MPIForm
             ' Cancellation is checked only after a step's equilibrium has been computed and its
             ' plot stored. A stop request therefore waits for the current step to finish and keeps
             ' that step's result.
-            If CType(sender, System.ComponentModel.BackgroundWorker).CancellationPending Then
+            If bw.CancellationPending Then
                 e.Cancel = True
                 Exit Sub
             End If

@@ -119,14 +119,14 @@ Partial Public NotInheritable Class MPIForm
         For i As Integer = 0 To tabCalcSteppedComp1.Controls.Count - 1
             ' All component value boxes share the name COMP_VALUE, so they are found by name
             ' rather than by position.
-            If CType(tabCalcSteppedComp1.Controls(i), Control).Name = COMP_VALUE Then
+            If tabCalcSteppedComp1.Controls(i).Name = COMP_VALUE Then
                 CType(tabCalcSteppedComp1.Controls(i), TextBox).Text = "1"
             End If
         Next
         UpdateAllCompositions(tabCalcSteppedComp1)
         grpMultiphaseEndComp.Enabled = False
         For i As Integer = 0 To tabCalcSteppedComp2.Controls.Count - 1
-            If CType(tabCalcSteppedComp2.Controls(i), Control).Name = COMP_VALUE Then
+            If tabCalcSteppedComp2.Controls(i).Name = COMP_VALUE Then
                 CType(tabCalcSteppedComp2.Controls(i), TextBox).Text = "1"
             End If
         Next
@@ -189,7 +189,7 @@ Partial Public NotInheritable Class MPIForm
             cmbCalcMappedPressureUnit.SelectedIndex = 0
             cmbCalcMappedDiagType.SelectedIndex = 0
             cmbCalcMappedCompUnits.SelectedIndex = 0
-            txtCalcMappedNumSteps.Text = CStr(100)
+            txtCalcMappedNumSteps.Text = "100"
             chkCalcMappedRefineNodes.Checked = True
             ' With exactly two components, the axes are named after them; otherwise the generic
             ' Start and End names are used.

@@ -102,7 +102,7 @@ Partial Public NotInheritable Class MPIForm
             .Comp1 = CompData1
             .Comp2 = CompData2
             .CompStep = CompData3
-            .NumSteps = CInt(NumSteps)
+            .NumSteps = NumSteps
             .NumComps = _complist.InitNumber
             .CompInAmount = CompInAmount
         End With
@@ -179,8 +179,7 @@ Partial Public NotInheritable Class MPIForm
         ' Only a cancelled run passes -1 to StorePlot. A finished run has already stored steps 1
         ' to NumSteps + 1.
         If e.Cancelled = True Then
-            Dim i As Integer = -1
-            MELBEMEX_API.StorePlot(i)
+            MELBEMEX_API.StorePlot(-1)
 
         End If
 
@@ -207,7 +206,6 @@ Partial Public NotInheritable Class MPIForm
     Private Sub SteppedThread_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles SteppedTempThread.ProgressChanged, SteppedCompThread.ProgressChanged
 
         Dim Progress As Integer = e.ProgressPercentage
-        Dim MaxStep As Integer = SteppedCalcProgress.SteppedCalcProgress.Maximum
         SteppedCalcProgress.SteppedCalcProgress.Value = e.ProgressPercentage
         SteppedCalcProgress.lblProgressText.Text = "Calculation " & CType(Progress, String)
         ' ProgressPercentage carries the step number, not a percentage. In the composition run 2
