@@ -569,7 +569,7 @@ Partial Public NotInheritable Class MPIForm
 
     End Sub
 
-    Private Sub SteppedTempThread_DoWork1(ByVal sender As System.Object,
+    Private Sub SteppedTempThread_DoWork(ByVal sender As System.Object,
     ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SteppedTempThread.DoWork
         Dim bw As BackgroundWorker
         bw = CType(sender, BackgroundWorker)

@@ -123,7 +123,7 @@ Partial Public NotInheritable Class MPIForm
     ''' Runs on a background thread. Results reach the screen only through ReportProgress and the
     ''' completed handler.
     ''' </summary>
-    Private Sub SteppedCompThread_DoWork1(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SteppedCompThread.DoWork
+    Private Sub SteppedCompThread_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SteppedCompThread.DoWork
 
         Dim worker As System.ComponentModel.BackgroundWorker = sender
         Dim CalcData As SteppedCompData = e.Argument
@@ -403,7 +403,7 @@ Partial Public NotInheritable Class MPIForm
     ''' <summary>
     ''' Runs on the background worker and draws only through AddPoint.
     ''' </summary>
-    Private Sub MappedCalcThread_DoWork1(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles MappedCalcThread.DoWork
+    Private Sub MappedCalcThread_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles MappedCalcThread.DoWork
 
         MELBEMEX_API.DLLFuncs.NEWISOSETUP_X_T()
 
@@ -637,7 +637,7 @@ Partial Public NotInheritable Class MPIForm
     ''' Runs for finished, aborted and failed runs. A worker error, then StopCalculation, decides
     ''' which title and log line are written.
     ''' </summary>
-    Private Sub CalcThread_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles MappedCalcThread.RunWorkerCompleted
+    Private Sub MappedCalcThread_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles MappedCalcThread.RunWorkerCompleted
 
         Isopleth.CalculationFinished = True
         Isopleth.Cursor = Cursors.Default
