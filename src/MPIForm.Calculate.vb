@@ -226,19 +226,19 @@ Partial Public NotInheritable Class MPIForm
 #Region "Validating Input In Text Boxes"
     Private Sub TemperatureTextBox_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Dim txt As TextBox = CType(sender, TextBox)
-        Dim unichar As String
+        Dim unitName As String
         ' In fixed-enthalpy mode the low box holds an enthalpy, which has no minimum.
         Dim CheckMin As Boolean = Not (txt.Equals(txtCalcSteppedTempLow) And radCalcTypeFixedEnthalpy.Checked)
         If txt.Equals(txtCalcSteppedTempLow) Or txt.Equals(txtCalcSteppedTempHigh) Then
-            unichar = cmbCalcSteppedTempUnit.SelectedItem.ToString
+            unitName = cmbCalcSteppedTempUnit.SelectedItem.ToString
         ElseIf txt.Equals(txtCalcMappedTempLow) Or txt.Equals(txtCalcMappedTempHigh) Then
-            unichar = cmbCalcMappedTempUnit.SelectedItem.ToString
+            unitName = cmbCalcMappedTempUnit.SelectedItem.ToString
         Else
-            unichar = " "
+            unitName = " "
         End If
         ' Boxes not tied to a unit combo get " ", which matches no case, so their text is left
         ' unchanged.
-        Select Case unichar
+        Select Case unitName
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Kelvin)
                 'Min K 
                 ValidateTextBoxAsNumeric(txt, 300, CheckMin, 0.01)
@@ -355,11 +355,11 @@ Partial Public NotInheritable Class MPIForm
             If BalanceComp = 0 Then
                 ' Defining the system size so need to check what fresh total is
                 Dim Total As Double = 0
-                Dim Resize As Double
+                Dim CompValue As Double
                 For Each Ctrl As Control In table.Controls
                     If Ctrl.Name = COMP_VALUE Then
-                        Resize = CDbl(CType(Ctrl, TextBox).Text)
-                        Total = Total + Resize
+                        CompValue = CDbl(CType(Ctrl, TextBox).Text)
+                        Total = Total + CompValue
                     End If
                 Next
                 For Each Ctrl As Control In table.Controls
@@ -546,11 +546,11 @@ Partial Public NotInheritable Class MPIForm
         ' Equal low and high temperatures give a zero step and a single point.
         Dim nsteps As Integer = If(TempStep = 0, 0, CInt((MaxTemp - MinTemp) / TempStep + 1.0E-7))
 
-        Dim tget As New SteppedTempData()
-        tget.TempMin = MinTemp
-        tget.TempMax = MaxTemp
-        tget.TempStep = TempStep
-        tget.NumSteps = nsteps
+        Dim TempData As New SteppedTempData()
+        TempData.TempMin = MinTemp
+        TempData.TempMax = MaxTemp
+        TempData.TempStep = TempStep
+        TempData.NumSteps = nsteps
 
         SteppedCalcProgress.Text = "Stepped Temperature Calculation"
         SteppedCalcProgress.lblProgressText.Text = ""
@@ -565,7 +565,7 @@ Partial Public NotInheritable Class MPIForm
 
         ' The worker gets its values from this SteppedTempData object and never reads form
         ' controls from the background thread.
-        SteppedTempThread.RunWorkerAsync(tget)
+        SteppedTempThread.RunWorkerAsync(TempData)
 
     End Sub
 

@@ -35,7 +35,7 @@ Partial Public NotInheritable Class MPIForm
         ' Display the stepped composition calulation results in GPH multiboxes
         Dim CompData1(_complist.Count) As Double
         Dim CompData2(_complist.Count) As Double
-        Dim CompData3(_complist.Count) As Double
+        Dim CompStep(_complist.Count) As Double
         Dim NumComps As Integer
 
         Dim CompInAmount As Boolean
@@ -89,7 +89,7 @@ Partial Public NotInheritable Class MPIForm
             MELBEMEX_API.SetGroupComposition(CompGroup1, i, CompData1(i))
             MELBEMEX_API.SetGroupComposition(CompGroup2, i, CompData2(i))
             ' Calculate the size of the step for each component
-            CompData3(i) = (CompData2(i) - CompData1(i)) / NumSteps
+            CompStep(i) = (CompData2(i) - CompData1(i)) / NumSteps
         Next
 
         ' Set the range and number of steps for the composition loop
@@ -101,7 +101,7 @@ Partial Public NotInheritable Class MPIForm
         With SteppedCompData
             .Comp1 = CompData1
             .Comp2 = CompData2
-            .CompStep = CompData3
+            .CompStep = CompStep
             .NumSteps = NumSteps
             .NumComps = _complist.InitNumber
             .CompInAmount = CompInAmount
@@ -752,7 +752,7 @@ Partial Public NotInheritable Class MPIForm
         Static LastY As Single = 0
 
         ' Temperature region range
-        Dim X_Internal As Single = CSng(TempLow) + y * (CSng(TempHigh) - CSng(TempLow))
+        Dim Y_Internal As Single = CSng(TempLow) + y * (CSng(TempHigh) - CSng(TempLow))
 
         'if code is general point - does this combine nearby points (within a specified tolerance) into a graphical point?
         If Code = AddPointCode.GeneralPoint Then
@@ -782,20 +782,20 @@ Partial Public NotInheritable Class MPIForm
         ' worker until it returns.
         Select Case Code
             Case AddPointCode.AddFirstPoint
-                ' X_Internal maps the fraction y onto the temperature axis. With TempLow 500,
+                ' Y_Internal maps the fraction y onto the temperature axis. With TempLow 500,
                 ' TempHigh 1500 and y = 0.25 it is 500 + 0.25 × 1000 = 750.
-                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, X_Internal)
+                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, Y_Internal)
 
             Case AddPointCode.GeneralPoint
-                Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, X_Internal)
+                Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, Y_Internal)
                 Isopleth.Invoke(New MethodInvoker(AddressOf Isopleth.Refresh))
 
             Case AddPointCode.NewSection
-                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, X_Internal)
+                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, Y_Internal)
 
             Case AddPointCode.SinglePoint
-                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, X_Internal)
-                Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, X_Internal)
+                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, Y_Internal)
+                Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, Y_Internal)
                 Isopleth.Invoke(New MethodInvoker(AddressOf Isopleth.Refresh))
 
         End Select
