@@ -1,11 +1,7 @@
-Imports MTThermoDB
 Imports System.ComponentModel
 
 Partial Public NotInheritable Class MPIForm
     Inherits System.Windows.Forms.Form
-
-    'Types for the substance and phase lists
-
 
     Private Sub UpdatePhaseLists()
         lstPhasesNormal.BeginUpdate()
@@ -230,19 +226,19 @@ Partial Public NotInheritable Class MPIForm
 #Region "Validating Input In Text Boxes"
     Private Sub TemperatureTextBox_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Dim txt As TextBox = CType(sender, TextBox)
-        Dim unichar As String
+        Dim unitName As String
         ' In fixed-enthalpy mode the low box holds an enthalpy, which has no minimum.
         Dim CheckMin As Boolean = Not (txt.Equals(txtCalcSteppedTempLow) And radCalcTypeFixedEnthalpy.Checked)
         If txt.Equals(txtCalcSteppedTempLow) Or txt.Equals(txtCalcSteppedTempHigh) Then
-            unichar = cmbCalcSteppedTempUnit.SelectedItem.ToString
+            unitName = cmbCalcSteppedTempUnit.SelectedItem.ToString
         ElseIf txt.Equals(txtCalcMappedTempLow) Or txt.Equals(txtCalcMappedTempHigh) Then
-            unichar = cmbCalcMappedTempUnit.SelectedItem.ToString
+            unitName = cmbCalcMappedTempUnit.SelectedItem.ToString
         Else
-            unichar = " "
+            unitName = " "
         End If
         ' Boxes not tied to a unit combo get " ", which matches no case, so their text is left
         ' unchanged.
-        Select Case unichar
+        Select Case unitName
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Kelvin)
                 'Min K 
                 ValidateTextBoxAsNumeric(txt, 300, CheckMin, 0.01)
@@ -359,11 +355,11 @@ Partial Public NotInheritable Class MPIForm
             If BalanceComp = 0 Then
                 ' Defining the system size so need to check what fresh total is
                 Dim Total As Double = 0
-                Dim Resize As Double
+                Dim CompValue As Double
                 For Each Ctrl As Control In table.Controls
                     If Ctrl.Name = COMP_VALUE Then
-                        Resize = CDbl(CType(Ctrl, TextBox).Text)
-                        Total = Total + Resize
+                        CompValue = CDbl(CType(Ctrl, TextBox).Text)
+                        Total = Total + CompValue
                     End If
                 Next
                 For Each Ctrl As Control In table.Controls
@@ -460,15 +456,13 @@ Partial Public NotInheritable Class MPIForm
         ' K, C, R and F. If the unit text matches none of them, SET_GPH_UNITS is not called.
         Select Case cmbCalcSteppedTempUnit.SelectedItem.ToString
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Kelvin)
-                res = 2
-                DLLFuncs.SET_GPH_UNITS(res, 1)
+                DLLFuncs.SET_GPH_UNITS(2, 1)
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Celsius)
                 'min K = -273.14 C
                 DLLFuncs.SET_GPH_UNITS(2, 2)
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Rankine)
                 'min K = 5/9*-459.67 =
-                res = 2
-                DLLFuncs.SET_GPH_UNITS(res, 3)
+                DLLFuncs.SET_GPH_UNITS(2, 3)
             Case Units.Temperature.ShortName(Units.Temperature.Unit.Fahrenheit)
                 'min K = 9/5*-273.14 + 32 = -459.67
                 DLLFuncs.SET_GPH_UNITS(2, 4)
@@ -552,11 +546,11 @@ Partial Public NotInheritable Class MPIForm
         ' Equal low and high temperatures give a zero step and a single point.
         Dim nsteps As Integer = If(TempStep = 0, 0, CInt((MaxTemp - MinTemp) / TempStep + 1.0E-7))
 
-        Dim tget As New SteppedTempData()
-        tget.TempMin = MinTemp
-        tget.TempMax = MaxTemp
-        tget.TempStep = TempStep
-        tget.NumSteps = nsteps
+        Dim TempData As New SteppedTempData()
+        TempData.TempMin = MinTemp
+        TempData.TempMax = MaxTemp
+        TempData.TempStep = TempStep
+        TempData.NumSteps = nsteps
 
         SteppedCalcProgress.Text = "Stepped Temperature Calculation"
         SteppedCalcProgress.lblProgressText.Text = ""
@@ -571,17 +565,16 @@ Partial Public NotInheritable Class MPIForm
 
         ' The worker gets its values from this SteppedTempData object and never reads form
         ' controls from the background thread.
-        SteppedTempThread.RunWorkerAsync(tget)
+        SteppedTempThread.RunWorkerAsync(TempData)
 
     End Sub
 
-    Private Sub SteppedTempThread_DoWork1(ByVal sender As System.Object,
+    Private Sub SteppedTempThread_DoWork(ByVal sender As System.Object,
     ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SteppedTempThread.DoWork
         Dim bw As BackgroundWorker
         bw = CType(sender, BackgroundWorker)
         Dim args As SteppedTempData = CType(e.Argument, SteppedTempData)
         Dim Temp As Double
-        'Get the information from the form fields first
         Dim MinTemp As Double = args.TempMin
         Dim MaxTemp As Double = args.TempMax
         Dim StepTemp As Double = args.TempStep
@@ -601,7 +594,7 @@ Partial Public NotInheritable Class MPIForm
             ' Cancellation is checked only after a step's equilibrium has been computed and its
             ' plot stored. A stop request therefore waits for the current step to finish and keeps
             ' that step's result.
-            If CType(sender, System.ComponentModel.BackgroundWorker).CancellationPending Then
+            If bw.CancellationPending Then
                 e.Cancel = True
                 Exit Sub
             End If

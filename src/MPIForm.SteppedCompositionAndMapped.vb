@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports MELBEMEX.AssemblyInfo
-Imports MELBEMEX.MPI
 
 Partial Public NotInheritable Class MPIForm
     Inherits Form
@@ -36,7 +35,7 @@ Partial Public NotInheritable Class MPIForm
         ' Display the stepped composition calulation results in GPH multiboxes
         Dim CompData1(_complist.Count) As Double
         Dim CompData2(_complist.Count) As Double
-        Dim CompData3(_complist.Count) As Double
+        Dim CompStep(_complist.Count) As Double
         Dim NumComps As Integer
 
         Dim CompInAmount As Boolean
@@ -90,7 +89,7 @@ Partial Public NotInheritable Class MPIForm
             MELBEMEX_API.SetGroupComposition(CompGroup1, i, CompData1(i))
             MELBEMEX_API.SetGroupComposition(CompGroup2, i, CompData2(i))
             ' Calculate the size of the step for each component
-            CompData3(i) = (CompData2(i) - CompData1(i)) / NumSteps
+            CompStep(i) = (CompData2(i) - CompData1(i)) / NumSteps
         Next
 
         ' Set the range and number of steps for the composition loop
@@ -102,8 +101,8 @@ Partial Public NotInheritable Class MPIForm
         With SteppedCompData
             .Comp1 = CompData1
             .Comp2 = CompData2
-            .CompStep = CompData3
-            .NumSteps = CInt(NumSteps)
+            .CompStep = CompStep
+            .NumSteps = NumSteps
             .NumComps = _complist.InitNumber
             .CompInAmount = CompInAmount
         End With
@@ -124,7 +123,7 @@ Partial Public NotInheritable Class MPIForm
     ''' Runs on a background thread. Results reach the screen only through ReportProgress and the
     ''' completed handler.
     ''' </summary>
-    Private Sub SteppedCompThread_DoWork1(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SteppedCompThread.DoWork
+    Private Sub SteppedCompThread_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles SteppedCompThread.DoWork
 
         Dim worker As System.ComponentModel.BackgroundWorker = sender
         Dim CalcData As SteppedCompData = e.Argument
@@ -180,8 +179,7 @@ Partial Public NotInheritable Class MPIForm
         ' Only a cancelled run passes -1 to StorePlot. A finished run has already stored steps 1
         ' to NumSteps + 1.
         If e.Cancelled = True Then
-            Dim i As Integer = -1
-            MELBEMEX_API.StorePlot(i)
+            MELBEMEX_API.StorePlot(-1)
 
         End If
 
@@ -208,7 +206,6 @@ Partial Public NotInheritable Class MPIForm
     Private Sub SteppedThread_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles SteppedTempThread.ProgressChanged, SteppedCompThread.ProgressChanged
 
         Dim Progress As Integer = e.ProgressPercentage
-        Dim MaxStep As Integer = SteppedCalcProgress.SteppedCalcProgress.Maximum
         SteppedCalcProgress.SteppedCalcProgress.Value = e.ProgressPercentage
         SteppedCalcProgress.lblProgressText.Text = "Calculation " & CType(Progress, String)
         ' ProgressPercentage carries the step number, not a percentage. In the composition run 2
@@ -406,7 +403,7 @@ Partial Public NotInheritable Class MPIForm
     ''' <summary>
     ''' Runs on the background worker and draws only through AddPoint.
     ''' </summary>
-    Private Sub MappedCalcThread_DoWork1(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles MappedCalcThread.DoWork
+    Private Sub MappedCalcThread_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles MappedCalcThread.DoWork
 
         MELBEMEX_API.DLLFuncs.NEWISOSETUP_X_T()
 
@@ -640,7 +637,7 @@ Partial Public NotInheritable Class MPIForm
     ''' Runs for finished, aborted and failed runs. A worker error, then StopCalculation, decides
     ''' which title and log line are written.
     ''' </summary>
-    Private Sub CalcThread_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles MappedCalcThread.RunWorkerCompleted
+    Private Sub MappedCalcThread_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles MappedCalcThread.RunWorkerCompleted
 
         Isopleth.CalculationFinished = True
         Isopleth.Cursor = Cursors.Default
@@ -755,7 +752,7 @@ Partial Public NotInheritable Class MPIForm
         Static LastY As Single = 0
 
         ' Temperature region range
-        Dim X_Internal As Single = CSng(TempLow) + y * (CSng(TempHigh) - CSng(TempLow))
+        Dim Y_Internal As Single = CSng(TempLow) + y * (CSng(TempHigh) - CSng(TempLow))
 
         'if code is general point - does this combine nearby points (within a specified tolerance) into a graphical point?
         If Code = AddPointCode.GeneralPoint Then
@@ -785,20 +782,20 @@ Partial Public NotInheritable Class MPIForm
         ' worker until it returns.
         Select Case Code
             Case AddPointCode.AddFirstPoint
-                ' X_Internal maps the fraction y onto the temperature axis. With TempLow 500,
+                ' Y_Internal maps the fraction y onto the temperature axis. With TempLow 500,
                 ' TempHigh 1500 and y = 0.25 it is 500 + 0.25 × 1000 = 750.
-                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, X_Internal)
+                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, Y_Internal)
 
             Case AddPointCode.GeneralPoint
-                Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, X_Internal)
+                Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, Y_Internal)
                 Isopleth.Invoke(New MethodInvoker(AddressOf Isopleth.Refresh))
 
             Case AddPointCode.NewSection
-                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, X_Internal)
+                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, Y_Internal)
 
             Case AddPointCode.SinglePoint
-                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, X_Internal)
-                Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, X_Internal)
+                Isopleth.Invoke(New PositionDelegate(AddressOf Isopleth.Position), x, Y_Internal)
+                Isopleth.Invoke(New JoinDelegate(AddressOf Isopleth.Join), x, Y_Internal)
                 Isopleth.Invoke(New MethodInvoker(AddressOf Isopleth.Refresh))
 
         End Select
