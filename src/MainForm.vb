@@ -249,9 +249,9 @@ Public Class MainForm
     End Sub
 
     Private Sub FileNewStatMechMenu(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileNewStatMech.Click
-        Dim statmeform As New StatMechForm
-        statmeform.MdiParent = Me
-        statmeform.Show()
+        Dim statmechform As New StatMechForm
+        statmechform.MdiParent = Me
+        statmechform.Show()
         WriteToLog("Created new StatMech file", True)
     End Sub
 
@@ -662,7 +662,7 @@ Public Class MainForm
     Public Function LoadMetafile(ByVal Filename As String, Optional ByVal DisplayFilename As String = "") As GraphicsForm
         LoadMetafile = Nothing
 
-        Dim myreadstream As Integer
+        Dim filenum As Integer
         Dim FullFilename As String = System.IO.Path.GetFullPath(Filename)
         Dim RealFilename As String
         Dim gform = New GraphicsForm(FullFilename)
@@ -689,8 +689,8 @@ Public Class MainForm
             Try
                 ' FreeFile returns a VB file number that is not in use; the graphics form reads
                 ' the metafile through it.
-                myreadstream = FreeFile()
-                gform.LoadMetafile(myreadstream)
+                filenum = FreeFile()
+                gform.LoadMetafile(filenum)
                 System.Windows.Forms.Cursor.Current = Cursors.Default
                 gform.Show()
                 gform.Refresh()
@@ -699,7 +699,7 @@ Public Class MainForm
             Catch
                 gform.Close()
                 WriteToLog("Error opening metafile: " & FullFilename, True)
-                FileClose(myreadstream)
+                FileClose(filenum)
                 Throw
             End Try
 

@@ -316,7 +316,7 @@ Public Class NewSystemForm
 
             ' This working-folder path is only the name given to the new document; the data comes
             ' from the two temp files.
-            Dim MPRFromScratch As String = IO.Path.Combine(Settings.WorkingFolder, "untitled.mpi")
+            Dim NewMPIName As String = IO.Path.Combine(Settings.WorkingFolder, "untitled.mpi")
             nerrs = MELBEMEX_API.OpenDataFile(InitialMPI, ResultMPR)
             If nerrs <> 0 Then
                 MELBEMEX_API.ReportErrors("There were errors opening the data file:")
@@ -324,7 +324,7 @@ Public Class NewSystemForm
             End If
 
             ' Load the new file.
-            Dim MP As New MPIForm(MPRFromScratch, InitialMPI, ResultMPR)
+            Dim MP As New MPIForm(NewMPIName, InitialMPI, ResultMPR)
             MP.MdiParent = MainForm.Instance()
             ' The document is built from temp files, so it starts marked unsaved.
             MP.FileUnsaved = True
