@@ -248,12 +248,12 @@ Public Class PhaseCollection
 
         For i = 1 To num_phases
             phs_name = MELBEMEX_API.PhaseName(i, PhaseListType.Initial)
-            Dim Dormant As Integer = MELBEMEX_API.PhaseStatus(i)
+            Dim phs_stat As Integer = MELBEMEX_API.PhaseStatus(i)
             model_name = MELBEMEX_API.PhaseModel(i)
             model_num = MELBEMEX_API.PhaseModelNum(i)
             has_pressure = MELBEMEX_API.PhaseHasPressure(i)
             ' Only a status of 0 marks the phase absent; every other value counts as normal.
-            If Dormant = 0 Then
+            If phs_stat = 0 Then
                 stat = Status.Absent
             Else
                 stat = Status.Normal
