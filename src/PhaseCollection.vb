@@ -240,11 +240,10 @@ Public Class PhaseCollection
         Dim model_num As Integer
         Dim model_name As String
         Dim has_pressure As Boolean
-        Dim list_type As PhaseListType = PhaseListType.Initial
 
         ' The count and each name come from the Initial list, so index i refers to the same phase
         ' in both calls.
-        num_phases = MELBEMEX_API.NumPhases(list_type)
+        num_phases = MELBEMEX_API.NumPhases(PhaseListType.Initial)
 
         For i = 1 To num_phases
             phs_name = MELBEMEX_API.PhaseName(i, PhaseListType.Initial)
