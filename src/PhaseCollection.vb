@@ -252,7 +252,7 @@ Public Class PhaseCollection
             model_num = MELBEMEX_API.PhaseModelNum(i)
             has_pressure = MELBEMEX_API.PhaseHasPressure(i)
             ' Only a status of 0 marks the phase absent; every other value counts as normal.
-            If phs_stat = 0 Then
+            If phs_stat = Status.Absent Then
                 stat = Status.Absent
             Else
                 stat = Status.Normal

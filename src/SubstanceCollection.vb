@@ -58,7 +58,7 @@ Public Class SubstanceCollection
             spc_name = MELBEMEX_API.SubstanceName(i, PhaseListType.Initial)
             spc_stat = MELBEMEX_API.SubstanceStatus(i)
             ' Only a status of 0 means absent; any nonzero value from the engine maps to Normal.
-            If spc_stat = 0 Then
+            If spc_stat = Status.Absent Then
                 stat = Status.Absent
             Else
                 stat = Status.Normal
