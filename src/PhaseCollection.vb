@@ -10,9 +10,6 @@ Public Enum PhaseSet
     Inactive
 End Enum
 
-''' <summary>
-''' Numbered from 0 in declaration order like PhaseSet, so Unary is 0 and Ordered is 2.
-''' </summary>
 Public Enum PhaseType
     Unary = 0
     Substitutional
