@@ -70,8 +70,8 @@ Public Class DatabaseCollection
         Dim iDbase As Integer
         ' Pre-filled with spaces so Length gives the buffer size passed to the API; Trim later
         ' strips the padding.
-        Dim Title As New System.Text.StringBuilder(new string(" "c, 100))
-        Dim Name As New System.Text.StringBuilder(new string(" "c, 30))
+        Dim Title As New System.Text.StringBuilder(New String(" "c, 100))
+        Dim Name As New System.Text.StringBuilder(New String(" "c, 30))
         Dim TitleStr, NameStr, PrefixStr As String
         Dim idx As Integer
 
@@ -93,7 +93,7 @@ Public Class DatabaseCollection
             Else
                 PrefixStr = ""
             End If
-            Dim Dbase as new Database(NameStr, PrefixStr, TitleStr, iDbase)
+            Dim Dbase As New Database(NameStr, PrefixStr, TitleStr, iDbase)
             Add(Dbase)
         Next
     End Sub
