@@ -10,9 +10,6 @@ Public Enum PhaseSet
     Inactive
 End Enum
 
-''' <summary>
-''' Numbered from 0 in declaration order like PhaseSet, so Unary is 0 and Ordered is 2.
-''' </summary>
 Public Enum PhaseType
     Unary = 0
     Substitutional
@@ -240,20 +237,19 @@ Public Class PhaseCollection
         Dim model_num As Integer
         Dim model_name As String
         Dim has_pressure As Boolean
-        Dim list_type As PhaseListType = PhaseListType.Initial
 
         ' The count and each name come from the Initial list, so index i refers to the same phase
         ' in both calls.
-        num_phases = MELBEMEX_API.NumPhases(list_type)
+        num_phases = MELBEMEX_API.NumPhases(PhaseListType.Initial)
 
         For i = 1 To num_phases
             phs_name = MELBEMEX_API.PhaseName(i, PhaseListType.Initial)
-            Dim Dormant As Integer = MELBEMEX_API.PhaseStatus(i)
+            Dim phs_stat As Integer = MELBEMEX_API.PhaseStatus(i)
             model_name = MELBEMEX_API.PhaseModel(i)
             model_num = MELBEMEX_API.PhaseModelNum(i)
             has_pressure = MELBEMEX_API.PhaseHasPressure(i)
             ' Only a status of 0 marks the phase absent; every other value counts as normal.
-            If Dormant = 0 Then
+            If phs_stat = Status.Absent Then
                 stat = Status.Absent
             Else
                 stat = Status.Normal
