@@ -299,8 +299,8 @@ Public Class GraphicsForm
         Dim symbol_char As String
         Dim symbol_size As Double
         Dim dojoin As Boolean = False
-        Dim doclipping As Boolean = False
-        Dim dolineline As Boolean = False
+        Dim dosymbols As Boolean = False
+        Dim dolines As Boolean = False
         Dim reply As String = ""
         Dim SpecifiedPoint As Boolean
 
@@ -345,9 +345,9 @@ Public Class GraphicsForm
                                 path(path_point_idx).X = CDbl(data(0))
                                 path(path_point_idx).Y = CDbl(data(1))
                                 path_point_idx += 1
-                            ElseIf doclipping Then
+                            ElseIf dosymbols Then
                                 Symbol(symbol_char, CDbl(data(0)), CDbl(data(1)), symbol_size)
-                            ElseIf dolineline Then
+                            ElseIf dolines Then
                                 ' After LINE_START, the first point becomes a POSITN and the rest
                                 ' become JOINs.
                                 If SpecifiedPoint Then
@@ -360,10 +360,10 @@ Public Class GraphicsForm
                         End If
                     Else
                         'No longer processing cell data
-                        doclipping = False
+                        dosymbols = False
                         ' Any non-data line ends symbol and line mode and stores a pending polygon
                         ' before the command itself is handled. The default polygon colour is 2.
-                        dolineline = False
+                        dolines = False
 
                         If path_point_idx >= 0 Then
                             ' Add path to polygon by default if in path mode.
@@ -418,11 +418,11 @@ Public Class GraphicsForm
                                 ' CInt on a non-number raises InvalidCastException, which the
                                 ' handler below reports together with the offending line.
                                 If data.Length > 1 Then LineStyle(CInt(data(1)))
-                                dolineline = True
+                                dolines = True
                                 SpecifiedPoint = True
 
                             Case "LINE_END"
-                                dolineline = False
+                                dolines = False
 
                             Case "LOGO"
                                 If data.Length = 4 AndAlso CheckNumericParamsValid(data, New Integer() {1, 2, 3}) Then
@@ -501,11 +501,11 @@ Public Class GraphicsForm
                                 ' SYMBOLS_START only changes the symbol character.
                                 If data.Length >= 3 AndAlso Utils.IsValidNumber(data(2)) Then
                                     symbol_size = CDbl(data(2))
-                                    doclipping = True
+                                    dosymbols = True
                                 End If
 
                             Case "SYMBOLS_END"
-                                doclipping = False
+                                dosymbols = False
 
                             Case "CLIPON"
                                 Me.ClipOn()
@@ -674,14 +674,14 @@ Public Class GraphicsForm
     ''' <summary>
     ''' Height is width / 1.3 to match the page aspect; 1300 gives 1000 pixels.
     ''' </summary>
-    Public Function SaveAsBitmap(ByVal filename As String, ByVal form As System.Drawing.Imaging.ImageFormat, ByVal width As Integer) As Boolean
+    Public Function SaveAsBitmap(ByVal filename As String, ByVal format As System.Drawing.Imaging.ImageFormat, ByVal width As Integer) As Boolean
         Dim bmpHeight As Integer = width / 1.3F 'A4 format + legend
 
         Dim b As Bitmap = New Bitmap(width, bmpHeight, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
         Dim g As Graphics = Graphics.FromImage(b)
         g.Clear(Color.White)
         DrawGraphics(g, 0, 0, width, bmpHeight)
-        b.Save(filename, form)
+        b.Save(filename, format)
 
         g.Dispose()
         b.Dispose()
@@ -711,8 +711,8 @@ Public Class GraphicsForm
     Public Overrides Sub Refresh()
         ' http://www.codeproject.com/Articles/37642/Avoiding-InvokeRequired
         If Me.InvokeRequired Then
-            Dim ssd As New RefreshDelegate(AddressOf Refresh)
-            Me.Invoke(ssd, New Object() {})
+            Dim refreshDel As New RefreshDelegate(AddressOf Refresh)
+            Me.Invoke(refreshDel, New Object() {})
         Else
             If Me.GraphicsArea.ClientSize.Height > 0 And Me.GraphicsArea.ClientSize.Width > 0 Then
                 DrawGraphics(GraphicsBuffer.Graphics(), 0, 0, GraphicsArea.ClientSize.Width, GraphicsArea.ClientSize.Height)
@@ -1383,7 +1383,7 @@ Public Class GraphicsForm
     Private Sub DrawLogo(ByVal LogoCentre As PointD, ByVal Size As Double, ByVal AddVersion As Boolean, ByVal Version As String)
         Dim OldPSpace As MELBEMEXMetafile.PSpace = CurrentPSpace.Clone()
         Dim OldMap As MELBEMEXMetafile.Map = CurrentMap.Clone()
-        Dim OldLogoStyle As Integer
+        Dim OldLineStyle As Integer
         Dim PSpaceMin, PSpaceMax, MapMin, MapMax As PointD
 
         'Need to set up PSpace and Map appropriately and then redefined them at the
@@ -1399,7 +1399,7 @@ Public Class GraphicsForm
         CurrentMap.Define(MapMin.X, MapMin.Y, MapMax.X, MapMax.Y)
 
         ClippingStatus = False
-        OldLogoStyle = CurrentLineStyle
+        OldLineStyle = CurrentLineStyle
 
 
         Dim LogoPath() As PointD
@@ -1509,7 +1509,7 @@ Public Class GraphicsForm
         End If
 
         'Reset original line style and axis definitions
-        CurrentLineStyle = OldLogoStyle
+        CurrentLineStyle = OldLineStyle
         CurrentPSpace = OldPSpace
         CurrentMap = OldMap
 
