@@ -1525,9 +1525,9 @@ Public Class GraphicsForm
         Dim Alignment As StringAlignment = StringAlignment.Near
         Dim LineAlignment As StringAlignment = StringAlignment.Near
         Dim DrawFont As Font
-        Dim SubsuperscriptScale As Integer = 0
-        Dim SubsuperscriptOffset As Integer = 0
-        Dim SubsuperscriptOrientation As Integer = 0
+        Dim CharStyle As Integer = 0
+        Dim ItalicStyle As Integer = 0
+        Dim UnderlineStyle As Integer = 0
         Dim ScaledSize As Single
         Dim BaseLineSpace As Single
         Dim FontSize As Single
@@ -1601,19 +1601,19 @@ Public Class GraphicsForm
                     Case "L"
                         LineAlignment = StringAlignment.Far
                     Case "9"
-                        SubsuperscriptOrientation = 4
+                        UnderlineStyle = FontStyle.Underline
                         ' The sum is passed to AddString as the FontStyle value: G adds Italic
                         ' (2), 9 adds Underline (4), and H and D take them away.
-                        SubsuperscriptScale = 0 + SubsuperscriptOffset + SubsuperscriptOrientation
+                        CharStyle = 0 + ItalicStyle + UnderlineStyle
                     Case "D"
-                        SubsuperscriptOrientation = 0
-                        SubsuperscriptScale = 0 + SubsuperscriptOffset + SubsuperscriptOrientation
+                        UnderlineStyle = 0
+                        CharStyle = 0 + ItalicStyle + UnderlineStyle
                     Case "G"
-                        SubsuperscriptOffset = 2
-                        SubsuperscriptScale = 0 + SubsuperscriptOffset + SubsuperscriptOrientation
+                        ItalicStyle = FontStyle.Italic
+                        CharStyle = 0 + ItalicStyle + UnderlineStyle
                     Case "H"
-                        SubsuperscriptOffset = 0
-                        SubsuperscriptScale = 0 + SubsuperscriptOffset + SubsuperscriptOrientation
+                        ItalicStyle = 0
+                        CharStyle = 0 + ItalicStyle + UnderlineStyle
                     Case "3"
                         'Roman style font
                         CharFont = "Arial"
@@ -1692,7 +1692,7 @@ Public Class GraphicsForm
 
                 ' AddString takes the em size in world units, so points are divided by 0.75 to
                 ' give pixels at 96 per inch; 12 pt becomes 16.
-                this_path.AddString(this_char, DrawFont.FontFamily, SubsuperscriptScale, DrawFont.Size / 0.75F, stringorigin, StringFormat)
+                this_path.AddString(this_char, DrawFont.FontFamily, CharStyle, DrawFont.Size / 0.75F, stringorigin, StringFormat)
 
                 'Measure each character to find where the next one goes.
                 If CurrentGraphicsIsPrinter Then
