@@ -606,7 +606,7 @@ Public Class GraphicsForm
                 PrintLine(filenum, ThisTextLine)
                 ThisTextLine = String.Format("XANNOT  ""{0}""", nextaxis.XAnnotation)
                 PrintLine(filenum, ThisTextLine)
-                ThisTextLine = String.Format("YANNOT  ""{0}""", nextaxis.Yannotation)
+                ThisTextLine = String.Format("YANNOT  ""{0}""", nextaxis.YAnnotation)
                 PrintLine(filenum, ThisTextLine)
                 ThisTextLine = String.Format("XMIN  {0}", nextaxis.XMin)
                 PrintLine(filenum, ThisTextLine)
@@ -1776,7 +1776,7 @@ Public Class GraphicsForm
         'X and Y offsets get used to define x=0, y = 0 differently.
         'Xscale and Yscale are used in the annotation and label generation
         XAnnot = ax.XAnnotation.Trim()
-        YAnnot = ax.Yannotation.Trim()
+        YAnnot = ax.YAnnotation.Trim()
         TitleStr = ax.Title.Trim()
 
         'Create scaling, etc. in the direction of the x axis
@@ -1822,10 +1822,10 @@ Public Class GraphicsForm
             End If
 
             If Yscale > 1 Then
-                YAnnot = "(" & Trim(ax.Yannotation) & " - " & _
+                YAnnot = "(" & Trim(ax.YAnnotation) & " - " & _
                      Trim(CStr(AxisYOffset)) & ") * " & Trim(Yscale.ToString)
             Else
-                YAnnot = Trim(ax.Yannotation) & " - " & _
+                YAnnot = Trim(ax.YAnnotation) & " - " & _
                          Trim(CStr(AxisYOffset))
             End If
         End If
@@ -2176,7 +2176,7 @@ Public Class GraphicsForm
         Dim axisobject As New MELBEMEXMetafile.Axis
         axisobject.Title = Title
         axisobject.XAnnotation = XAnnotation
-        axisobject.Yannotation = YAnnotation
+        axisobject.YAnnotation = YAnnotation
         axisobject.NumXTicks = NumXTicks
         axisobject.XTickSpace = XTickSpace
         axisobject.NumYTicks = NumYTicks
@@ -2414,7 +2414,7 @@ Public Class GraphicsForm
 
         Public Class Axis
             Public XAnnotation As String = "X Axis"
-            Public Yannotation As String = "Y Axis"
+            Public YAnnotation As String = "Y Axis"
             Public Title As String = "MELBEMEX Graph"
             Public NumXTicks As Integer = -6    'Use negative numbers to define fixed number of ticks per axis
             Public NumYTicks As Integer = -5
