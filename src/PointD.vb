@@ -1,8 +1,6 @@
 Imports System.Drawing
 
 Public Structure PointD
-    ' These data members are accessible from any code with access to an instance
-    ' of the Point structure.
     Public X As Double
     Public Y As Double
 
@@ -23,8 +21,6 @@ End Structure
 
 
 Public Structure SizeD
-    ' These data members are accessible from any code with access to an instance
-    ' of the Size structure.
     Public Width As Double
     Public Height As Double
 
