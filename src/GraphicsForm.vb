@@ -299,8 +299,8 @@ Public Class GraphicsForm
         Dim symbol_char As String
         Dim symbol_size As Double
         Dim dojoin As Boolean = False
-        Dim doclipping As Boolean = False
-        Dim dolineline As Boolean = False
+        Dim dosymbols As Boolean = False
+        Dim dolines As Boolean = False
         Dim reply As String = ""
         Dim SpecifiedPoint As Boolean
 
@@ -345,9 +345,9 @@ Public Class GraphicsForm
                                 path(path_point_idx).X = CDbl(data(0))
                                 path(path_point_idx).Y = CDbl(data(1))
                                 path_point_idx += 1
-                            ElseIf doclipping Then
+                            ElseIf dosymbols Then
                                 Symbol(symbol_char, CDbl(data(0)), CDbl(data(1)), symbol_size)
-                            ElseIf dolineline Then
+                            ElseIf dolines Then
                                 ' After LINE_START, the first point becomes a POSITN and the rest
                                 ' become JOINs.
                                 If SpecifiedPoint Then
@@ -360,10 +360,10 @@ Public Class GraphicsForm
                         End If
                     Else
                         'No longer processing cell data
-                        doclipping = False
+                        dosymbols = False
                         ' Any non-data line ends symbol and line mode and stores a pending polygon
                         ' before the command itself is handled. The default polygon colour is 2.
-                        dolineline = False
+                        dolines = False
 
                         If path_point_idx >= 0 Then
                             ' Add path to polygon by default if in path mode.
@@ -418,11 +418,11 @@ Public Class GraphicsForm
                                 ' CInt on a non-number raises InvalidCastException, which the
                                 ' handler below reports together with the offending line.
                                 If data.Length > 1 Then LineStyle(CInt(data(1)))
-                                dolineline = True
+                                dolines = True
                                 SpecifiedPoint = True
 
                             Case "LINE_END"
-                                dolineline = False
+                                dolines = False
 
                             Case "LOGO"
                                 If data.Length = 4 AndAlso CheckNumericParamsValid(data, New Integer() {1, 2, 3}) Then
@@ -501,11 +501,11 @@ Public Class GraphicsForm
                                 ' SYMBOLS_START only changes the symbol character.
                                 If data.Length >= 3 AndAlso Utils.IsValidNumber(data(2)) Then
                                     symbol_size = CDbl(data(2))
-                                    doclipping = True
+                                    dosymbols = True
                                 End If
 
                             Case "SYMBOLS_END"
-                                doclipping = False
+                                dosymbols = False
 
                             Case "CLIPON"
                                 Me.ClipOn()
@@ -606,7 +606,7 @@ Public Class GraphicsForm
                 PrintLine(filenum, ThisTextLine)
                 ThisTextLine = String.Format("XANNOT  ""{0}""", nextaxis.XAnnotation)
                 PrintLine(filenum, ThisTextLine)
-                ThisTextLine = String.Format("YANNOT  ""{0}""", nextaxis.Yannotation)
+                ThisTextLine = String.Format("YANNOT  ""{0}""", nextaxis.YAnnotation)
                 PrintLine(filenum, ThisTextLine)
                 ThisTextLine = String.Format("XMIN  {0}", nextaxis.XMin)
                 PrintLine(filenum, ThisTextLine)
@@ -674,14 +674,14 @@ Public Class GraphicsForm
     ''' <summary>
     ''' Height is width / 1.3 to match the page aspect; 1300 gives 1000 pixels.
     ''' </summary>
-    Public Function SaveAsBitmap(ByVal filename As String, ByVal form As System.Drawing.Imaging.ImageFormat, ByVal width As Integer) As Boolean
+    Public Function SaveAsBitmap(ByVal filename As String, ByVal format As System.Drawing.Imaging.ImageFormat, ByVal width As Integer) As Boolean
         Dim bmpHeight As Integer = width / 1.3F 'A4 format + legend
 
         Dim b As Bitmap = New Bitmap(width, bmpHeight, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
         Dim g As Graphics = Graphics.FromImage(b)
         g.Clear(Color.White)
         DrawGraphics(g, 0, 0, width, bmpHeight)
-        b.Save(filename, form)
+        b.Save(filename, format)
 
         g.Dispose()
         b.Dispose()
@@ -711,8 +711,8 @@ Public Class GraphicsForm
     Public Overrides Sub Refresh()
         ' http://www.codeproject.com/Articles/37642/Avoiding-InvokeRequired
         If Me.InvokeRequired Then
-            Dim ssd As New RefreshDelegate(AddressOf Refresh)
-            Me.Invoke(ssd, New Object() {})
+            Dim refreshDel As New RefreshDelegate(AddressOf Refresh)
+            Me.Invoke(refreshDel, New Object() {})
         Else
             If Me.GraphicsArea.ClientSize.Height > 0 And Me.GraphicsArea.ClientSize.Width > 0 Then
                 DrawGraphics(GraphicsBuffer.Graphics(), 0, 0, GraphicsArea.ClientSize.Width, GraphicsArea.ClientSize.Height)
@@ -1383,7 +1383,7 @@ Public Class GraphicsForm
     Private Sub DrawLogo(ByVal LogoCentre As PointD, ByVal Size As Double, ByVal AddVersion As Boolean, ByVal Version As String)
         Dim OldPSpace As MELBEMEXMetafile.PSpace = CurrentPSpace.Clone()
         Dim OldMap As MELBEMEXMetafile.Map = CurrentMap.Clone()
-        Dim OldLogoStyle As Integer
+        Dim OldLineStyle As Integer
         Dim PSpaceMin, PSpaceMax, MapMin, MapMax As PointD
 
         'Need to set up PSpace and Map appropriately and then redefined them at the
@@ -1399,7 +1399,7 @@ Public Class GraphicsForm
         CurrentMap.Define(MapMin.X, MapMin.Y, MapMax.X, MapMax.Y)
 
         ClippingStatus = False
-        OldLogoStyle = CurrentLineStyle
+        OldLineStyle = CurrentLineStyle
 
 
         Dim LogoPath() As PointD
@@ -1509,7 +1509,7 @@ Public Class GraphicsForm
         End If
 
         'Reset original line style and axis definitions
-        CurrentLineStyle = OldLogoStyle
+        CurrentLineStyle = OldLineStyle
         CurrentPSpace = OldPSpace
         CurrentMap = OldMap
 
@@ -1525,9 +1525,9 @@ Public Class GraphicsForm
         Dim Alignment As StringAlignment = StringAlignment.Near
         Dim LineAlignment As StringAlignment = StringAlignment.Near
         Dim DrawFont As Font
-        Dim SubsuperscriptScale As Integer = 0
-        Dim SubsuperscriptOffset As Integer = 0
-        Dim SubsuperscriptOrientation As Integer = 0
+        Dim CharStyle As Integer = 0
+        Dim ItalicStyle As Integer = 0
+        Dim UnderlineStyle As Integer = 0
         Dim ScaledSize As Single
         Dim BaseLineSpace As Single
         Dim FontSize As Single
@@ -1601,19 +1601,19 @@ Public Class GraphicsForm
                     Case "L"
                         LineAlignment = StringAlignment.Far
                     Case "9"
-                        SubsuperscriptOrientation = 4
+                        UnderlineStyle = FontStyle.Underline
                         ' The sum is passed to AddString as the FontStyle value: G adds Italic
                         ' (2), 9 adds Underline (4), and H and D take them away.
-                        SubsuperscriptScale = 0 + SubsuperscriptOffset + SubsuperscriptOrientation
+                        CharStyle = 0 + ItalicStyle + UnderlineStyle
                     Case "D"
-                        SubsuperscriptOrientation = 0
-                        SubsuperscriptScale = 0 + SubsuperscriptOffset + SubsuperscriptOrientation
+                        UnderlineStyle = 0
+                        CharStyle = 0 + ItalicStyle + UnderlineStyle
                     Case "G"
-                        SubsuperscriptOffset = 2
-                        SubsuperscriptScale = 0 + SubsuperscriptOffset + SubsuperscriptOrientation
+                        ItalicStyle = FontStyle.Italic
+                        CharStyle = 0 + ItalicStyle + UnderlineStyle
                     Case "H"
-                        SubsuperscriptOffset = 0
-                        SubsuperscriptScale = 0 + SubsuperscriptOffset + SubsuperscriptOrientation
+                        ItalicStyle = 0
+                        CharStyle = 0 + ItalicStyle + UnderlineStyle
                     Case "3"
                         'Roman style font
                         CharFont = "Arial"
@@ -1692,7 +1692,7 @@ Public Class GraphicsForm
 
                 ' AddString takes the em size in world units, so points are divided by 0.75 to
                 ' give pixels at 96 per inch; 12 pt becomes 16.
-                this_path.AddString(this_char, DrawFont.FontFamily, SubsuperscriptScale, DrawFont.Size / 0.75F, stringorigin, StringFormat)
+                this_path.AddString(this_char, DrawFont.FontFamily, CharStyle, DrawFont.Size / 0.75F, stringorigin, StringFormat)
 
                 'Measure each character to find where the next one goes.
                 If CurrentGraphicsIsPrinter Then
@@ -1776,7 +1776,7 @@ Public Class GraphicsForm
         'X and Y offsets get used to define x=0, y = 0 differently.
         'Xscale and Yscale are used in the annotation and label generation
         XAnnot = ax.XAnnotation.Trim()
-        YAnnot = ax.Yannotation.Trim()
+        YAnnot = ax.YAnnotation.Trim()
         TitleStr = ax.Title.Trim()
 
         'Create scaling, etc. in the direction of the x axis
@@ -1822,10 +1822,10 @@ Public Class GraphicsForm
             End If
 
             If Yscale > 1 Then
-                YAnnot = "(" & Trim(ax.Yannotation) & " - " & _
+                YAnnot = "(" & Trim(ax.YAnnotation) & " - " & _
                      Trim(CStr(AxisYOffset)) & ") * " & Trim(Yscale.ToString)
             Else
-                YAnnot = Trim(ax.Yannotation) & " - " & _
+                YAnnot = Trim(ax.YAnnotation) & " - " & _
                          Trim(CStr(AxisYOffset))
             End If
         End If
@@ -2176,7 +2176,7 @@ Public Class GraphicsForm
         Dim axisobject As New MELBEMEXMetafile.Axis
         axisobject.Title = Title
         axisobject.XAnnotation = XAnnotation
-        axisobject.Yannotation = YAnnotation
+        axisobject.YAnnotation = YAnnotation
         axisobject.NumXTicks = NumXTicks
         axisobject.XTickSpace = XTickSpace
         axisobject.NumYTicks = NumYTicks
@@ -2414,7 +2414,7 @@ Public Class GraphicsForm
 
         Public Class Axis
             Public XAnnotation As String = "X Axis"
-            Public Yannotation As String = "Y Axis"
+            Public YAnnotation As String = "Y Axis"
             Public Title As String = "MELBEMEX Graph"
             Public NumXTicks As Integer = -6    'Use negative numbers to define fixed number of ticks per axis
             Public NumYTicks As Integer = -5
