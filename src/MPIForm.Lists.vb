@@ -559,7 +559,7 @@ Partial Public NotInheritable Class MPIForm
     End Sub
 
     'Move all items in SelectedList to ChangeTo
-    Private Shadows Sub ChangeList(SelectedList As ListView.SelectedListViewItemCollection, ChangeTo As Status)
+    Private Sub ChangeList(SelectedList As ListView.SelectedListViewItemCollection, ChangeTo As Status)
         For Each l As ListViewItem In SelectedList
             ' Rows tagged with anything other than a Phase or Substance are left unchanged.
             If TypeOf l.Tag Is Phase Then
@@ -655,7 +655,7 @@ Partial Public NotInheritable Class MPIForm
     End Sub
 
     'Update the list of components with the information from _complist
-    Private Shadows Sub UpdateCompLists()
+    Private Sub UpdateCompLists()
 
         lstCompsNormal.BeginUpdate()
         lstCompsNormal.Items.Clear()
