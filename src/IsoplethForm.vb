@@ -197,7 +197,6 @@ Public Class IsoplethForm
                                     Return
                                 End If
                                 angle = CDbl(LabelDialog.updownTextAngle.Value)
-                                Dim wrap As Boolean = LabelDialog.chkWrap.Checked
                             End If
 
                             ' The label is placed at the clicked point in diagram coordinates.
