@@ -631,7 +631,7 @@ Public Class GraphicsForm
                     PrintLine(filenum, ThisTextLine)
                 End If
 
-                ThisTextLine = String.Format("AXIS")
+                ThisTextLine = "AXIS"
                 PrintLine(filenum, ThisTextLine)
 
             ElseIf TypeOf (nextobject) Is MELBEMEXMetafile.Logo Then
@@ -1211,7 +1211,7 @@ Public Class GraphicsForm
                 SymbolLetter = Chr(172)  'Black up arrow
                 WingDingPrintFont = "Wingdings 2"
                 SecondXShift = 0
-                SecondYShift = 0.14433759450912476
+                SecondYShift = 0.1443376F
             Case "D"
                 SymbolLetter = Chr(176)   'Small box with cross
                 WingDingPrintFont = "Wingdings 2"
@@ -1227,7 +1227,7 @@ Public Class GraphicsForm
                 SymbolLetter = Chr(172)  'black down arrow
                 WingDingPrintFont = "Wingdings 2"
                 SecondXShift = 0
-                SecondYShift = -0.14433759450912476
+                SecondYShift = -0.1443376F
             Case "H"
                 SymbolLetter = "Y"  'star - Ystar  (wingdings)
                 WingDingPrintFont = "Wingdings"
@@ -1269,14 +1269,14 @@ Public Class GraphicsForm
                 SecondFontPrint = "Wingdings 3"
                 SymbolLetter = Chr(172) 'black left arrow
                 WingDingPrintFont = "Wingdings 2"
-                SecondXShift = 0.14433759450912476
+                SecondXShift = 0.1443376F
                 SecondYShift = 0
             Case "T"
                 SymbolSecondLetter = "w"
                 SecondFontPrint = "Wingdings 3"
                 SymbolLetter = Chr(172) 'black right arrow 
                 WingDingPrintFont = "Wingdings 2"
-                SecondXShift = -0.14433759450912476
+                SecondXShift = -0.1443376F
                 SecondYShift = 0
             Case "U"
                 SymbolLetter = Chr(199) 'Solid triangle
@@ -1604,16 +1604,16 @@ Public Class GraphicsForm
                         UnderlineStyle = FontStyle.Underline
                         ' The sum is passed to AddString as the FontStyle value: G adds Italic
                         ' (2), 9 adds Underline (4), and H and D take them away.
-                        CharStyle = 0 + ItalicStyle + UnderlineStyle
+                        CharStyle = ItalicStyle + UnderlineStyle
                     Case "D"
                         UnderlineStyle = 0
-                        CharStyle = 0 + ItalicStyle + UnderlineStyle
+                        CharStyle = ItalicStyle + UnderlineStyle
                     Case "G"
                         ItalicStyle = FontStyle.Italic
-                        CharStyle = 0 + ItalicStyle + UnderlineStyle
+                        CharStyle = ItalicStyle + UnderlineStyle
                     Case "H"
                         ItalicStyle = 0
-                        CharStyle = 0 + ItalicStyle + UnderlineStyle
+                        CharStyle = ItalicStyle + UnderlineStyle
                     Case "3"
                         'Roman style font
                         CharFont = "Arial"
